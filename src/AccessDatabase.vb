@@ -47,7 +47,7 @@ Public Class AccessDatabase
 
     'Execute SQL on the database
     Public Function ExecuteSQL(ByVal strSQL As String, Optional ByVal displayErrorMessage As Boolean = False) As Boolean
-        Dim objCommand = -1
+        Dim objCommand As Object = -1
         Dim blnReturn As Boolean
 
         _connectDBObjects(objCommand)
@@ -74,8 +74,8 @@ Public Class AccessDatabase
 
     'Open record set
     Public Function OpenRecordSet(ByRef theDataSet As DataSet, ByVal strSQL As String, Optional ByVal theDataSetName As String = "theData", Optional ByVal displayErrorMessage As Boolean = True) As Boolean
-        Dim objCommand = -1
-        Dim objAdapter = -1
+        Dim objCommand As Object = -1
+        Dim objAdapter As Object = -1
         Dim blnReturn As Boolean
 
         _connectDBObjects(objCommand, objAdapter)
@@ -174,7 +174,7 @@ Public Class AccessDatabase
     'Delete a record
     Public Function DeleteRecord(ByVal theTableName As String, ByVal thePKFieldName As String, ByVal theRecordID As Integer, Optional ByVal displayErrorMessage As Boolean = True) As Boolean
         Dim strSQL As String
-        Dim objCommand = -1
+        Dim objCommand As Object = -1
         Dim blnReturn As Boolean
 
         _connectDBObjects(objCommand)
@@ -205,8 +205,8 @@ Public Class AccessDatabase
         Dim intReturn As Integer
         Dim strSQL As String
         Dim theData As New DataSet
-        Dim objCommand = -1
-        Dim objAdapter = -1
+        Dim objCommand As Object = -1
+        Dim objAdapter As Object = -1
 
         _connectDBObjects(objCommand, objAdapter)
         Try
@@ -244,11 +244,11 @@ Public Class AccessDatabase
     End Function
 
     'Load data into the specified list
-    Public Function LoadDataIntoList(ByRef theListOrComboBox, ByVal strSQL As String, Optional ByVal displayErrorMessage As Boolean = True) As Boolean
+    Public Function LoadDataIntoList(ByRef theListOrComboBox As Object, ByVal strSQL As String, Optional ByVal displayErrorMessage As Boolean = True) As Boolean
         Dim blnReturn As Boolean
         Dim theData As New DataSet
-        Dim objCommand = -1
-        Dim objAdapter = -1
+        Dim objCommand As Object = -1
+        Dim objAdapter As Object = -1
         Dim i As Long
 
         _connectDBObjects(objCommand, objAdapter)
@@ -385,8 +385,8 @@ Public Class AccessDatabase
 
         Dim lngReturn As Long = -1
         Dim theData As New DataSet
-        Dim objCommand = -1
-        Dim objAdapter = -1
+        Dim objCommand As Object = -1
+        Dim objAdapter As Object = -1
         Dim i As Short
         Dim j As Long
         Dim strFieldType As String
@@ -502,8 +502,8 @@ Public Class AccessDatabase
     Public Function DoesRecordExist(ByVal theTableName As String, ByVal theFieldName As String, ByVal theFieldValue As String, Optional ByVal displayErrorMessage As Boolean = True) As Boolean
         Dim strSQL As String
         Dim theData As New DataSet
-        Dim objCommand = -1
-        Dim objAdapter = -1
+        Dim objCommand As Object = -1
+        Dim objAdapter As Object = -1
         Dim blnReturn As Boolean
 
         _connectDBObjects(objCommand, objAdapter)
@@ -541,8 +541,8 @@ Public Class AccessDatabase
     Public Function IsRecordNull(ByVal theTableName As String, ByVal thePKFieldName As String, ByVal theRecordID As Integer, ByVal theFieldNameToCheck As String, Optional ByVal displayErrorMessage As Boolean = True) As Boolean
         Dim strSQL As String
         Dim theData As New DataSet
-        Dim objCommand = -1
-        Dim objAdapter = -1
+        Dim objCommand As Object = -1
+        Dim objAdapter As Object = -1
         Dim blnReturn As Boolean
 
         _connectDBObjects(objCommand, objAdapter)
@@ -586,8 +586,8 @@ Public Class AccessDatabase
         Dim blnReturn As Boolean
         Dim strSQL As String
         Dim theData As New DataSet
-        Dim objCommand = -1
-        Dim objAdapter = -1
+        Dim objCommand As Object = -1
+        Dim objAdapter As Object = -1
 
         _connectDBObjects(objCommand, objAdapter)
         Try
@@ -624,8 +624,8 @@ Public Class AccessDatabase
     Public Function GetRecordStringFromString(ByVal theTableName As String, ByVal theStringToSearchForFieldName As String, ByVal theStringToSearchFor As String, ByVal theReturnFieldName As String, Optional ByVal displayErrorMessage As Boolean = True) As String
         Dim strSQL As String
         Dim theData As New DataSet
-        Dim objCommand = -1
-        Dim objAdapter = -1
+        Dim objCommand As Object = -1
+        Dim objAdapter As Object = -1
         Dim strReturn As String
 
         _connectDBObjects(objCommand, objAdapter)
@@ -665,8 +665,8 @@ Public Class AccessDatabase
     Public Function GetRecordStringFromID(ByVal theTableName As String, ByVal thePKFieldName As String, ByVal theRecordID As Integer, ByVal theReturnFieldName As String, Optional ByVal displayErrorMessage As Boolean = True) As String
         Dim strSQL As String
         Dim theData As New DataSet
-        Dim objCommand = -1
-        Dim objAdapter = -1
+        Dim objCommand As Object = -1
+        Dim objAdapter As Object = -1
         Dim strReturn As String
 
         _connectDBObjects(objCommand, objAdapter)
@@ -707,8 +707,8 @@ Public Class AccessDatabase
     Public Function GetRecordIDFromString(ByVal theTableName As String, ByVal theSearchStringFieldName As String, ByVal theSearchString As String, ByVal thePKFieldName As String, Optional ByVal displayErrorMessage As Boolean = True) As Integer
         Dim strSQL As String
         Dim theData As New DataSet
-        Dim objCommand = -1
-        Dim objAdapter = -1
+        Dim objCommand As Object = -1
+        Dim objAdapter As Object = -1
         Dim intReturn As Integer
 
         _connectDBObjects(objCommand, objAdapter)
@@ -749,7 +749,7 @@ Public Class AccessDatabase
     Public Function EditFieldDataType(ByVal theTableName As String, ByVal theFieldName As String, ByVal theNewDataType As String, Optional ByVal displayErrorMessage As Boolean = True) As Boolean
         Dim blnReturn As Boolean
         Dim strSQL As String
-        Dim objCommand = -1
+        Dim objCommand As Object = -1
 
         _connectDBObjects(objCommand)
 
@@ -779,7 +779,7 @@ Public Class AccessDatabase
     Public Function DeleteField(ByVal theTableName As String, ByVal theFieldName As String, Optional ByVal displayErrorMessage As Boolean = True) As Boolean
         Dim blnReturn As Boolean
         Dim strSQL As String
-        Dim objCommand = -1
+        Dim objCommand As Object = -1
 
         _connectDBObjects(objCommand)
 
@@ -810,7 +810,7 @@ Public Class AccessDatabase
     Public Function AddField(ByVal theTableName As String, ByVal theFieldName As String, ByVal theDataType As String, Optional ByVal primaryKey As Boolean = False, Optional ByVal displayErrorMessage As Boolean = True) As Boolean
         Dim blnReturn As Boolean
         Dim strSQL As String
-        Dim objCommand = -1
+        Dim objCommand As Object = -1
 
         _connectDBObjects(objCommand)
 
@@ -847,7 +847,7 @@ Public Class AccessDatabase
     Public Function DeleteTable(ByVal theTableName As String, Optional ByVal displayErrorMessage As Boolean = True) As Boolean
         Dim blnReturn As Boolean
         Dim strSQL As String
-        Dim objCommand = -1
+        Dim objCommand As Object = -1
 
         _connectDBObjects(objCommand)
 
@@ -878,7 +878,7 @@ Public Class AccessDatabase
     Public Function AddTable(ByVal theTableName As String, Optional ByVal displayErrorMessage As Boolean = True) As Boolean
         Dim blnReturn As Boolean
         Dim strSQL As String
-        Dim objCommand = -1
+        Dim objCommand As Object = -1
 
         _connectDBObjects(objCommand)
 
@@ -908,7 +908,7 @@ Public Class AccessDatabase
     'Check for existence of an 'Access' field
     Public Function DoesFieldExist(ByVal theTableName As String, ByVal theFieldName As String) As Boolean
         Dim strSQL As String
-        Dim objCommand = -1
+        Dim objCommand As Object = -1
         Dim blnReturn As Boolean
 
         _connectDBObjects(objCommand)

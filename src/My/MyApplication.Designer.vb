@@ -14,11 +14,6 @@ Namespace My
             Me.EnableVisualStyles = true
             Me.SaveMySettingsOnExit = true
             Me.ShutDownStyle = Global.Microsoft.VisualBasic.ApplicationServices.ShutdownMode.AfterMainFormCloses
-            Me.HighDpiMode = Global.System.Windows.Forms.HighDpiMode.SystemAware
-        End Sub
-        
-        Private Sub MyApplication_ApplyApplicationDefaults(ByVal sender As Object, ByVal e As Global.Microsoft.VisualBasic.ApplicationServices.ApplyApplicationDefaultsEventArgs) Handles Me.ApplyApplicationDefaults
-            e.ColorMode = Global.System.Windows.Forms.SystemColorMode.System
         End Sub
         
         <Global.System.Diagnostics.DebuggerStepThroughAttribute()>  _
