@@ -116,7 +116,11 @@ Partial Public Class frmMain
 
     Public Function ResizeImageWithAlpha(ByVal originalImage As Image, ByVal newWidth As Integer, ByVal newHeight As Integer) As Bitmap
         Dim newImage As New Bitmap(newWidth, newHeight)
-        newImage.SetResolution(originalImage.HorizontalResolution, originalImage.VerticalResolution)
+        ' Mono's GDI+ gives new bitmaps, and so ImageList images, a resolution of 0, which
+        ' SetResolution refuses; such an image keeps the new bitmap's own.
+        If originalImage.HorizontalResolution > 0 Then
+            newImage.SetResolution(originalImage.HorizontalResolution, originalImage.VerticalResolution)
+        End If
 
         Using g As Graphics = Graphics.FromImage(newImage)
             ' SourceCopy writes the source alpha as it is instead of blending onto the blank

@@ -3,7 +3,7 @@
 ''' </summary>
 Module modNICTraffic
 
-    Public instance As String
+    Public instance As String = ""
     Public pc As New PerformanceCounterCategory("Network Interface")
     ''' <summary>
     ''' Built with no instance name; GetNICTraffic sets InstanceName before reading.
