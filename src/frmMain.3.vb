@@ -432,15 +432,15 @@ Partial Public Class frmMain
             ' exceed PingDownCount.
             logsDB.OpenRecordSet(PastRecords, strSQL, "theData", False)
 
-            ' Walks from oldest to newest. A failure (0) adds one and a success (-1, the stored
-            ' True) resets the count to zero, so the result is the run of failures just before the
+            ' Walks from oldest to newest. A failure (0) adds one and a success (1) resets the
+            ' count to zero, so the result is the run of failures just before the
             ' current log. Example: with PingDownCount 3 and earlier logs ok, fail, fail, the
             ' count ends at 2.
             For p = PastRecords.Tables("theData").Rows.Count - 1 To 0 Step -1
                 If PastRecords.Tables("theData").Rows(p).Item("logSuccess") = 0 Then
                     lngUpDownTime += 1
                 End If
-                If PastRecords.Tables("theData").Rows(p).Item("logSuccess") = -1 Then
+                If PastRecords.Tables("theData").Rows(p).Item("logSuccess") = 1 Then
                     lngUpDownTime = 0
                 End If
             Next p

@@ -1,0 +1,95 @@
+Imports System.Reflection
+
+''' <summary>
+''' The host check and its notifications, through the main window's own code.
+''' </summary>
+Public Class CheckTests
+
+    Private ReadOnly _frmMain As New frmMain()
+
+    Private Function CallPrivate(strName As String, ParamArray args As Object()) As Object
+        Return GetType(frmMain).GetMethod(strName, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(_frmMain, args)
+    End Function
+
+    Private Property NotificationEmail As String
+        Get
+            Return CStr(GetType(frmMain).GetField("_strNotificationEmail", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(_frmMain))
+        End Get
+        Set(value As String)
+            GetType(frmMain).GetField("_strNotificationEmail", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(_frmMain, value)
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' One ping result as PingResult handles it: the notification is built before the log is stored.
+    ''' Returns the notification text it produced.
+    ''' </summary>
+    Private Function PingResult(lngHostID As Long, bolSuccess As Boolean) As String
+        NotificationEmail = ""
+        Dim intLatency As Integer = If(bolSuccess, 5, Settings.PingTimeOut)
+        CallPrivate("BuildNotification", lngHostID, logsDB.GetLastLogID() + 1, bolSuccess, CLng(intLatency), Now)
+        AddLog(lngHostID, Now, intLatency, bolSuccess)
+        Return NotificationEmail
+    End Function
+
+    <Fact>
+    Public Sub CheckPingsEnabledHostsAndSkipsNamelessOnes()
+        NewDatabase()
+        Dim lngLoopback As Long = AddHost("Loopback", "127.0.0.1")
+        Dim lngDisabled As Long = AddHost("Disabled", "127.0.0.2", False)
+        AddHost("Nameless", "")
+
+        _frmMain.bgwCheckHosts.RunWorkerAsync()
+        Do While _frmMain.bgwCheckHosts.IsBusy
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        Loop
+
+        Dim tblLogs As DataTable = Query("SELECT logHstID, logSuccess FROM tblLogs")
+        Assert.Equal(1, tblLogs.Rows.Count)
+        Assert.Equal(lngLoopback, CLng(tblLogs.Rows(0)("logHstID")))
+        Assert.Equal(1L, CLng(tblLogs.Rows(0)("logSuccess")))
+        Assert.Equal(1, Query("SELECT evtID FROM tblEvents WHERE evtDetail LIKE 'Skipped checking ''Nameless''%'").Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub DownIsNotifiedOnceWhenTheFailureRunReachesPingDownCount()
+        NewDatabase()
+        Dim lngHost As Long = AddHost("Web server", "127.0.0.1")
+
+        Assert.Equal("", PingResult(lngHost, True))
+        Assert.Equal("", PingResult(lngHost, False))
+        Assert.Equal("", PingResult(lngHost, False))
+        Assert.Equal("Web server (127.0.0.1): Connection failed 3 times in a row (" & Settings.PingTimeOut & "ms)", PingResult(lngHost, False))
+        Assert.Equal("", PingResult(lngHost, False))
+        Assert.Equal("Web server (127.0.0.1): Connection succeeded (5ms)", PingResult(lngHost, True))
+    End Sub
+
+    <Fact>
+    Public Sub ShortOutageRecoversSilentlyAndTheNextRunCountsAfresh()
+        NewDatabase()
+        Dim lngHost As Long = AddHost("Web server", "127.0.0.1")
+
+        For Each bolSuccess As Boolean In {True, False, True, False, False, True}
+            Assert.Equal("", PingResult(lngHost, bolSuccess))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub FailedDiscordSendIsQueued()
+        NewDatabase()
+        Settings.DiscordSend = True
+        Settings.DiscordURL = "http://127.0.0.1:9/webhook"
+        Try
+            NotificationEmail = "Web server (127.0.0.1): Connection failed"
+            CallPrivate("PerformNotifications")
+
+            Assert.Equal(1, _frmMain.EmailQueueCount())
+            Assert.Equal(1, Query("SELECT evtID FROM tblEvents WHERE evtDetail LIKE 'Error sending Discord notification (will be queued%'").Rows.Count)
+        Finally
+            Settings.DiscordSend = False
+            Settings.DiscordURL = ""
+        End Try
+    End Sub
+
+End Class
