@@ -571,7 +571,7 @@ Namespace My
 
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("244")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("140")>  _
         Public Property Splitter() As Integer
             Get
                 Return CType(Me("Splitter"),Integer)
@@ -679,7 +679,7 @@ Namespace My
 
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("-1")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
         Public Property frmMain_WindowState() As Integer
             Get
                 Return CType(Me("frmMain_WindowState"),Integer)
