@@ -39,11 +39,17 @@ Public Class CheckTests
         Dim lngDisabled As Long = AddHost("Disabled", "127.0.0.2", False)
         AddHost("Nameless", "")
 
+        ' As on the program's UI thread, the check's completion is handled through the message loop.
+        Dim ctxTest As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        Dim bolDone As Boolean = False
+        AddHandler _frmMain.bgwCheckHosts.RunWorkerCompleted, Sub() bolDone = True
         _frmMain.bgwCheckHosts.RunWorkerAsync()
-        Do While _frmMain.bgwCheckHosts.IsBusy
+        Do Until bolDone
             Application.DoEvents()
-            Threading.Thread.Sleep(50)
+            Threading.Thread.Sleep(20)
         Loop
+        Threading.SynchronizationContext.SetSynchronizationContext(ctxTest)
 
         Dim tblLogs As DataTable = Query("SELECT logHstID, logSuccess FROM tblLogs")
         Assert.Equal(1, tblLogs.Rows.Count)
