@@ -1,0 +1,107 @@
+Imports System.Threading
+
+''' <summary>
+''' The host dialog, the trace route and the settings dialog's reduce-accuracy, driven as a user
+''' drives them.
+''' </summary>
+Public Class FormTests
+
+    Private ReadOnly _ctxTest As SynchronizationContext = SynchronizationContext.Current
+
+    Public Sub New()
+        ' As on the program's UI thread, background work reports through the message loop.
+        SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        NewDatabase()
+    End Sub
+
+    Private Sub PumpUntil(fnDone As Func(Of Boolean))
+        Dim stpWait As Stopwatch = Stopwatch.StartNew()
+        Do Until fnDone() OrElse stpWait.Elapsed.TotalSeconds > 30
+            Application.DoEvents()
+            Thread.Sleep(20)
+        Loop
+        SynchronizationContext.SetSynchronizationContext(_ctxTest)
+        Assert.True(fnDone())
+    End Sub
+
+    ''' <summary>
+    ''' Answers the message boxes a background worker shows: "Yes" where it asks, "OK" otherwise.
+    ''' </summary>
+    Private Sub AnswerMessageBoxes(intCount As Integer)
+        Dim thdAnswer As New Thread(
+            Sub()
+                Dim stpWait As Stopwatch = Stopwatch.StartNew()
+                Do While intCount > 0 And stpWait.Elapsed.TotalSeconds < 30
+                    For Each frmBox As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                        Dim butAnswer As Button = frmBox.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes")
+                        If butAnswer Is Nothing Then butAnswer = frmBox.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "OK")
+                        If butAnswer IsNot Nothing AndAlso frmBox.Visible AndAlso frmBox.GetType().Name.Contains("MessageBox") Then
+                            frmBox.Invoke(Sub() butAnswer.PerformClick())
+                            intCount -= 1
+                        End If
+                    Next
+                    Thread.Sleep(100)
+                Loop
+            End Sub)
+        thdAnswer.IsBackground = True
+        thdAnswer.Start()
+    End Sub
+
+    <Fact>
+    Public Sub SavedHostIsTheRowTheCheckReads()
+        logsDB.hostAdd()
+        Dim frmHost As frmHost = ServerSonar.My.MyProject.Forms.frmHost
+        frmHost.txtDescription.Text = "Loopback"
+        frmHost.txtHostName.Text = "127.0.0.1"
+        frmHost.butSave.PerformClick()
+
+        Dim tblChecked As DataTable = Query("SELECT * FROM tblHosts WHERE hstEnabled=1 ORDER BY hstDescription;")
+        Assert.Equal(1, tblChecked.Rows.Count)
+        Assert.Equal("Loopback", tblChecked.Rows(0)("hstDescription"))
+        Assert.Equal("127.0.0.1", tblChecked.Rows(0)("hstHostName"))
+    End Sub
+
+    <Fact>
+    Public Sub CancelledNewHostLeavesNoRow()
+        logsDB.hostAdd()
+        ServerSonar.My.MyProject.Forms.frmHost.butCancel.PerformClick()
+
+        Assert.Equal(0, Query("SELECT * FROM tblHosts").Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub TraceToLoopbackEndsOnTheFirstHop()
+        Dim frmTrace As New frmResolve()
+        frmTrace.Show()
+        frmTrace.txtTraceIP.Text = "127.0.0.1"
+        frmTrace.InitiateTrace()
+        PumpUntil(Function() frmTrace.butTrace.Enabled)
+
+        Assert.Equal(1, frmTrace.lstTrace.Items.Count)
+        Assert.Equal("127.0.0.1", frmTrace.lstTrace.Items(0).SubItems(1).Text)
+        frmTrace.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ReduceAccuracyAveragesPairsOfLogs()
+        Dim lngHost As Long = AddHost("Loopback", "127.0.0.1")
+        For intLatency As Integer = 10 To 50 Step 10
+            AddLog(lngHost, Now.AddSeconds(intLatency), intLatency, True)
+        Next
+
+        Dim frmOptions As New frmSettings()
+        frmOptions.Show()
+        AnswerMessageBoxes(2)
+        Dim ctlPage As Control = frmOptions.butClean
+        Do Until TypeOf ctlPage Is TabPage
+            ctlPage = ctlPage.Parent
+        Loop
+        frmOptions.TabControl1.SelectedTab = ctlPage
+        frmOptions.butClean.PerformClick()
+        PumpUntil(Function() Not frmOptions.BackgroundWorker1.IsBusy)
+
+        Assert.Equal({15.0, 35.0, 50.0}, Query("SELECT logLatency FROM tblLogs ORDER BY logTimeDate").Rows.Cast(Of DataRow).Select(Function(r) CDbl(r(0))).ToArray())
+        frmOptions.Close()
+    End Sub
+
+End Class
