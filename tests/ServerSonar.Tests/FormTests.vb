@@ -5,6 +5,7 @@ Imports System.Threading
 ''' drives them.
 ''' </summary>
 Public Class FormTests
+    Implements IDisposable
 
     Private ReadOnly _ctxTest As SynchronizationContext = SynchronizationContext.Current
 
@@ -20,8 +21,11 @@ Public Class FormTests
             Application.DoEvents()
             Thread.Sleep(20)
         Loop
-        SynchronizationContext.SetSynchronizationContext(_ctxTest)
         Assert.True(fnDone())
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        SynchronizationContext.SetSynchronizationContext(_ctxTest)
     End Sub
 
     ''' <summary>
@@ -80,6 +84,22 @@ Public Class FormTests
         Assert.Equal(1, frmTrace.lstTrace.Items.Count)
         Assert.Equal("127.0.0.1", frmTrace.lstTrace.Items(0).SubItems(1).Text)
         frmTrace.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SweepFindsTheLoopbackRangeAndAddsOnlyNewHosts()
+        AddHost("Loopback", "127.0.0.1")
+        Dim frmSweep As New frmPingSweep()
+        frmSweep.Show()
+        frmSweep.chkResolve.Checked = False
+        AnswerMessageBoxes(3)
+        frmSweep.butScan.PerformClick()
+        PumpUntil(Function() frmSweep.butScan.Text = "Scan" AndAlso frmSweep.lstIPAddresses.Items.Count = 256)
+
+        frmSweep.butSave.PerformClick()
+        Assert.Equal(256, Query("SELECT * FROM tblHosts").Rows.Count)
+        Assert.Equal(1, Query("SELECT * FROM tblHosts WHERE hstHostName='127.0.0.1'").Rows.Count)
+        frmSweep.Close()
     End Sub
 
     <Fact>
