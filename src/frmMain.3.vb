@@ -331,6 +331,11 @@ Partial Public Class frmMain
 
             If My.Settings.NotifyByEmail = True And _strNotificationEmail <> "" Then
                 SMTP.Host = My.Settings.EmailSMTPServer
+                SMTP.Port = My.Settings.EmailPort
+                SMTP.EnableSsl = My.Settings.EmailSSL
+                If My.Settings.EmailUserName <> "" Or My.Settings.EmailPassword <> "" Then
+                    SMTP.Credentials = New Net.NetworkCredential(My.Settings.EmailUserName, My.Settings.EmailPassword)
+                End If
 
                 With msg
                     .Subject = "Server Sonar status change information from " + _cpuHostName

@@ -82,6 +82,32 @@ Public Class CheckTests
     End Sub
 
     <Fact>
+    Public Sub EmailNotificationReachesTheConfiguredServer()
+        NewDatabase()
+        Dim prcSmtp As Process = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-m aiosmtpd -n -l 127.0.0.1:2525") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Settings.NotifyByEmail = True
+        Settings.EmailSMTPServer = "127.0.0.1"
+        Settings.EmailPort = 2525
+        Settings.EmailAddressFrom = "sonar@example.com"
+        Settings.EmailAddressTo = "admin@example.com"
+        Try
+            Dim stpWait As Stopwatch = Stopwatch.StartNew()
+            Do Until stpWait.Elapsed.TotalSeconds > 10 OrElse Net.NetworkInformation.IPGlobalProperties.GetIPGlobalProperties().GetActiveTcpListeners().Any(Function(p) p.Port = 2525)
+                Threading.Thread.Sleep(100)
+            Loop
+            NotificationEmail = "Web server (127.0.0.1): Connection failed"
+            CallPrivate("PerformNotifications")
+
+            Assert.Equal(0, _frmMain.EmailQueueCount())
+            Assert.Equal(1, Query("SELECT evtID FROM tblEvents WHERE evtDetail = 'Notification e-mail sent'").Rows.Count)
+        Finally
+            prcSmtp.Kill()
+            Settings.NotifyByEmail = False
+            Settings.EmailPort = 25
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub FailedDiscordSendIsQueued()
         NewDatabase()
         Settings.DiscordSend = True
