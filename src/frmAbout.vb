@@ -43,7 +43,7 @@ Public Class frmAbout
     Private Sub bgwVersionCheck_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles bgwVersionCheck.RunWorkerCompleted
         'Run when completed
         lblUpdate01.Text = UpdateChecker.GetVersionInfoText(UpdateChecker.WebsiteVersion)
-        If UpdateChecker.WebsiteVersion.Substring(0, 6) = "Error:" Then
+        If UpdateChecker.WebsiteVersion.StartsWith("Error:") Then
             lblUpdate02.Visible = False
         ElseIf UpdateChecker.WebsiteUpgradeAvailable = True Then
             lblUpdate02.Visible = True
