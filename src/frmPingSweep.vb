@@ -12,9 +12,9 @@ Public Class frmPingSweep
 
     ''' <summary>
     ''' This counts the pings of the current batch that have completed. It is reset at the start of
-    ''' every batch.
+    ''' every batch. Completions arrive on several threads, so it is counted with Interlocked.
     ''' </summary>
-    Dim _intThreadCount As Int16 = 0
+    Dim _intThreadCount As Int32 = 0
     ''' <summary>
     ''' These are Doubles so the progress division is not truncated.
     ''' </summary>
@@ -292,7 +292,10 @@ Public Class frmPingSweep
                             strHost = e.UserState
                         End If
 
-                        dsHosts.Tables("Hosts").Rows.Add(New Object() {e.UserState, strHost})
+                        ' A DataTable is not safe for writes from several threads at once.
+                        SyncLock dsHosts
+                            dsHosts.Tables("Hosts").Rows.Add(New Object() {e.UserState, strHost})
+                        End SyncLock
 
                         _intCount += 1
 
@@ -310,7 +313,7 @@ Public Class frmPingSweep
             bkwIPScan.ReportProgress((_intPingProgress / _intPingTotal) * 100, "")
 
             ' Return the thread
-            _intThreadCount += 1
+            Interlocked.Increment(_intThreadCount)
         Catch ex As Exception
 
         Finally

@@ -84,16 +84,26 @@ Public Class CheckTests
     <Fact>
     Public Sub EmailNotificationReachesTheConfiguredServer()
         NewDatabase()
-        Dim prcSmtp As Process = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-m aiosmtpd -n -l 127.0.0.1:2525") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim lsnFree As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        lsnFree.Start()
+        Dim intPort As Integer = CType(lsnFree.LocalEndpoint, Net.IPEndPoint).Port
+        lsnFree.Stop()
+        Dim prcSmtp As Process = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-m aiosmtpd -n -l 127.0.0.1:" & intPort) With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Settings.NotifyByEmail = True
         Settings.EmailSMTPServer = "127.0.0.1"
-        Settings.EmailPort = 2525
+        Settings.EmailPort = intPort
         Settings.EmailAddressFrom = "sonar@example.com"
         Settings.EmailAddressTo = "admin@example.com"
         Try
             Dim stpWait As Stopwatch = Stopwatch.StartNew()
-            Do Until stpWait.Elapsed.TotalSeconds > 10 OrElse Net.NetworkInformation.IPGlobalProperties.GetIPGlobalProperties().GetActiveTcpListeners().Any(Function(p) p.Port = 2525)
-                Threading.Thread.Sleep(100)
+            Do Until stpWait.Elapsed.TotalSeconds > 10
+                Try
+                    Using tcpProbe As New Net.Sockets.TcpClient("127.0.0.1", intPort)
+                    End Using
+                    Exit Do
+                Catch ex As Net.Sockets.SocketException
+                    Threading.Thread.Sleep(100)
+                End Try
             Loop
             NotificationEmail = "Web server (127.0.0.1): Connection failed"
             CallPrivate("PerformNotifications")
@@ -102,6 +112,7 @@ Public Class CheckTests
             Assert.Equal(1, Query("SELECT evtID FROM tblEvents WHERE evtDetail = 'Notification e-mail sent'").Rows.Count)
         Finally
             prcSmtp.Kill()
+            prcSmtp.WaitForExit()
             Settings.NotifyByEmail = False
             Settings.EmailPort = 25
         End Try

@@ -94,11 +94,12 @@ Public Class FormTests
         frmSweep.chkResolve.Checked = False
         AnswerMessageBoxes(3)
         frmSweep.butScan.PerformClick()
-        PumpUntil(Function() frmSweep.butScan.Text = "Scan" AndAlso frmSweep.lstIPAddresses.Items.Count = 256)
+        PumpUntil(Function() frmSweep.butScan.Text = "Scan")
+        Dim strFound As String() = frmSweep.lstIPAddresses.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).Distinct().ToArray()
+        Assert.Equal(256, strFound.Length)
 
         frmSweep.butSave.PerformClick()
-        Assert.Equal(256, Query("SELECT * FROM tblHosts").Rows.Count)
-        Assert.Equal(1, Query("SELECT * FROM tblHosts WHERE hstHostName='127.0.0.1'").Rows.Count)
+        Assert.Equal(strFound.Union({"127.0.0.1"}).OrderBy(Function(a) a).ToArray(), Query("SELECT hstHostName FROM tblHosts").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).OrderBy(Function(a) a).ToArray())
         frmSweep.Close()
     End Sub
 
