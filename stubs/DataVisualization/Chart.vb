@@ -323,7 +323,8 @@ Namespace System.Windows.Forms.DataVisualization.Charting
 
         Private Shared Sub DrawSeries(g As Graphics, s As Series, map As PlotMap)
             Dim secondary As Boolean = s.YAxisType = AxisType.Secondary
-            Dim pts As PointF() = s.Points.Select(Function(p) New PointF(map.PX(p.XValue), map.PY(p.YValues(0), secondary))).ToArray()
+            Dim marks As PointF() = s.Points.Select(Function(p) New PointF(map.PX(p.XValue), map.PY(p.YValues(0), secondary))).ToArray()
+            Dim pts As PointF() = marks
             Dim markersOnly As Boolean = s.ChartType = SeriesChartType.Point OrElse s.ChartType = SeriesChartType.FastPoint OrElse s.ChartType = SeriesChartType.Bubble
 
             Using pen As New Pen(s.Color, Math.Max(1, s.BorderWidth))
@@ -357,7 +358,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             If markersOnly OrElse (s.MarkerStyle <> MarkerStyle.None AndAlso s.MarkerSize > 0) Then
                 Dim size As Single = Math.Max(2, s.MarkerSize)
                 Using b As New SolidBrush(If(s.MarkerColor.IsEmpty OrElse markersOnly, s.Color, s.MarkerColor))
-                    For Each p In s.Points.Select(Function(q) New PointF(map.PX(q.XValue), map.PY(q.YValues(0), secondary)))
+                    For Each p In marks
                         g.FillEllipse(b, p.X - size / 2, p.Y - size / 2, size, size)
                     Next
                 End Using
