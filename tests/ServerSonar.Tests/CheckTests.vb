@@ -45,10 +45,7 @@ Public Class CheckTests
         Dim bolDone As Boolean = False
         AddHandler _frmMain.bgwCheckHosts.RunWorkerCompleted, Sub() bolDone = True
         _frmMain.bgwCheckHosts.RunWorkerAsync()
-        Do Until bolDone
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
+        PumpUntil(Function() bolDone)
         Threading.SynchronizationContext.SetSynchronizationContext(ctxTest)
 
         Dim tblLogs As DataTable = Query("SELECT logHstID, logSuccess FROM tblLogs")

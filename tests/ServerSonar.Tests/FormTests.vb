@@ -15,15 +15,6 @@ Public Class FormTests
         NewDatabase()
     End Sub
 
-    Private Sub PumpUntil(fnDone As Func(Of Boolean))
-        Dim stpWait As Stopwatch = Stopwatch.StartNew()
-        Do Until fnDone() OrElse stpWait.Elapsed.TotalSeconds > 30
-            Application.DoEvents()
-            Thread.Sleep(20)
-        Loop
-        Assert.True(fnDone())
-    End Sub
-
     Public Sub Dispose() Implements IDisposable.Dispose
         SynchronizationContext.SetSynchronizationContext(_ctxTest)
     End Sub

@@ -28,6 +28,18 @@ Friend Module TestDatabase
         Assert.True(logsDB.ExecuteSQL("INSERT INTO tblLogs (logHstID, logTimeDate, logLatency, logSuccess) VALUES (" & lngHostID & ", '" & SQLDateTime(dteTime) & "', " & intLatency & ", " & If(bolSuccess, 1, 0) & ")"))
     End Sub
 
+    ''' <summary>
+    ''' Runs the message loop, as the program's UI thread does, until fnDone holds (30 s at most).
+    ''' </summary>
+    Friend Sub PumpUntil(fnDone As Func(Of Boolean))
+        Dim stpWait As Stopwatch = Stopwatch.StartNew()
+        Do Until fnDone() OrElse stpWait.Elapsed.TotalSeconds > 30
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Assert.True(fnDone())
+    End Sub
+
     Friend Function Query(strSQL As String) As DataTable
         Dim dtsData As New DataSet
         Assert.True(logsDB.OpenRecordSet(dtsData, strSQL, "theData", False))
