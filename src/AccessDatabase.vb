@@ -1043,8 +1043,11 @@ Public Class AccessDatabase
                 FileSystem.Kill(strBackupFileName)
             End If
 
-            'Copy the database
-            System.IO.File.Copy(varDatabasePath, strBackupFileName)
+            'Copy the database through SQLite, so what is still in its write-ahead log comes along
+            Using dbBackup As New SQLiteConnection("Data Source =" & strBackupFileName & ";")
+                dbBackup.Open()
+                dbCon.BackupDatabase(dbBackup, "main", "main", -1, Nothing, 0)
+            End Using
 
             If theBackupType = dbBackupType.backupManual Then MsgBox("Backup completed successfully.", vbInformation)
 
