@@ -329,6 +329,28 @@ Partial Public Class frmMain
                 logsDB.AddEvent(Now(), "Discord notification sent", logsDB.EventType.TypeInfo, False)
             End If
 
+        Catch ex As Exception
+
+            'Add Discord messages to queue to be tried again when network/Internet available again
+            If (msgDiscord.Message <> "" And My.Settings.DiscordSend = True) Then
+                ' Only a Discord message that was built and failed to send is queued; the e-mail
+                ' below has its own Try. Discord and e-mail items share one queue.
+                msgDiscord.Message &= "\n*This message was queued at " + CStr(Now) + " due to initial failure to send*"
+                ' The queue is capped at EmailQueueMax. At the cap the oldest item is dropped
+                ' before the new one is added.
+                If _emailQueue.Count >= My.Settings.EmailQueueMax Then
+                    _emailQueue.Dequeue()
+                End If
+                _emailQueue.Enqueue(msgDiscord)
+                SetStatusText("Error sending Discord notification (will be queued and sent later): " & ex.Message, False)
+                logsDB.AddEvent(Now(), "Error sending Discord notification (will be queued and sent later): " & ex.Message, logsDB.EventType.TypeError, False)
+            Else
+                SetStatusText("Error generating notification: " & ex.Message, False)
+                logsDB.AddEvent(Now(), "Error generating notification: " & ex.Message, logsDB.EventType.TypeError, False)
+            End If
+        End Try
+
+        Try
             If My.Settings.NotifyByEmail = True And _strNotificationEmail <> "" Then
                 SMTP.Host = My.Settings.EmailSMTPServer
                 SMTP.Port = My.Settings.EmailPort
@@ -357,24 +379,6 @@ Partial Public Class frmMain
             End If
 
         Catch ex As Exception
-
-            'Add Discord messages to queue to be tried again when network/Internet available again
-            If (msgDiscord IsNot Nothing And My.Settings.DiscordSend = True) Then
-                ' Any exception in the Try lands here, whichever channel raised it, so each
-                ' enabled channel's message is queued. Discord and e-mail items share one queue.
-                msgDiscord.Message &= "\n*This message was queued at " + CStr(Now) + " due to initial failure to send*"
-                ' The queue is capped at EmailQueueMax. At the cap the oldest item is dropped
-                ' before the new one is added.
-                If _emailQueue.Count >= My.Settings.EmailQueueMax Then
-                    _emailQueue.Dequeue()
-                End If
-                _emailQueue.Enqueue(msgDiscord)
-                SetStatusText("Error sending Discord notification (will be queued and sent later): " & ex.Message, False)
-                logsDB.AddEvent(Now(), "Error sending Discord notification (will be queued and sent later): " & ex.Message, logsDB.EventType.TypeError, False)
-            Else
-                SetStatusText("Error generating notification: " & ex.Message, False)
-                logsDB.AddEvent(Now(), "Error generating notification: " & ex.Message, logsDB.EventType.TypeError, False)
-            End If
 
             'Add emails to queue to be tried again when network/Internet available again
             If (msg IsNot Nothing And My.Settings.NotifyByEmail = True) Then
