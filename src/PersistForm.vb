@@ -58,7 +58,7 @@ Public Class PersistForm
 #Region "Public Methods"
 
     ' #############################################################################################################################
-    Public Sub LoadStateSetting()
+    Public Sub LoadStateSetting(Optional alwaysMinimise As Boolean = False)
 
         ' #############################################################################################################################
 
@@ -67,7 +67,7 @@ Public Class PersistForm
         'constructor of the form. Since we aren't able to save the state on close, calling this method allows you to save and
         'reload the State in a way that doesn't cause the form to flash; just passing True to LoadSettings would cause the form
         'to flash (but would preserve the State for next time it is started, since we can save it on close)
-        _formStateLoad(_strForm)
+        _formStateLoad(_strForm, alwaysMinimise)
 
     End Sub
 

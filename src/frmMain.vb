@@ -61,6 +61,7 @@ Partial Public Class frmMain
     ''' </summary>
     Public Sub New()
         InitializeComponent()
+        _FormWindowSettings.LoadStateSetting(My.Settings.AlwaysMinimise)
     End Sub
 
     'Form overrides dispose to clean up the component list.
