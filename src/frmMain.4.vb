@@ -853,7 +853,7 @@ LogInsert:
     ''' </summary>
     ''' <param name="sender">Standard Click Sender</param>
     ''' <param name="e">Standard Click EventArgs</param>
-    Private Sub numAxisYMax_TextChanged(sender As Object, e As EventArgs) Handles numAxisYMax.TextChanged
+    Private Sub numAxisYMax_TextChanged(sender As Object, e As EventArgs) Handles numAxisYMax.TextChanged, numAxisYMax.ValueChanged
 
         'We ignore errors because sometimes when e.g. the hamachi adapter is uninstalled it will throw an error.
         On Error Resume Next

@@ -38,7 +38,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub numAxisYMin_TextChanged(sender As System.Object, e As System.EventArgs) Handles numAxisYMin.TextChanged
+    Private Sub numAxisYMin_TextChanged(sender As System.Object, e As System.EventArgs) Handles numAxisYMin.TextChanged, numAxisYMin.ValueChanged
 
         On Error Resume Next
 
