@@ -302,9 +302,7 @@ Partial Public Class frmSettings
 
             'Re-connect to the database - connection may have changed
             logsDB.DisconnectFromDatabase(True)
-            appConnectToDatabase()
-
-            Return True
+            Return appConnectToDatabase()
 
         Catch ex As Exception
             MsgBox("Error saving settings: " & ex.Message, MsgBoxStyle.Critical)
