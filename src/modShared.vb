@@ -156,12 +156,13 @@ Module modShared
 
     ''' <summary>
     ''' Copies the host list's area of the screen, as DrawToBitmap gives a blank ListView under Mono.
-    ''' The list is painted first, so the copy shows the figures just loaded.
+    ''' Pending paints run first (Mono's Refresh does not repaint the list's items), so the copy
+    ''' shows the figures just loaded.
     ''' </summary>
     Public Sub SaveDashboardToPicture(lstList As ListView, strFile As String)
         If Not My.Settings.ScreenshotDash Or strFile = "" Then Exit Sub
         Try
-            lstList.Refresh()
+            Application.DoEvents()
             Using bmpDash As New Bitmap(lstList.Width, lstList.Height)
                 Using g As Graphics = Graphics.FromImage(bmpDash)
                     g.CopyFromScreen(lstList.PointToScreen(Point.Empty), Point.Empty, lstList.Size)
