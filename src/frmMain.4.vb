@@ -719,6 +719,10 @@ LogInsert:
 
         logsDB.DisconnectFromDatabase(True)
 
+        'Remove the tray icon now: Mono's NotifyIcon does not join the form's components, and left
+        'to its finalizer it can keep the process from ending
+        sysTray.Dispose()
+
     End Sub
 
 #End Region
