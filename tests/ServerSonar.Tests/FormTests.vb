@@ -116,4 +116,82 @@ Public Class FormTests
         frmOptions.Close()
     End Sub
 
+    <Fact>
+    Public Sub EditedHostIsTheRowTheNextCheckReads()
+        Dim lngHost As Long = AddHost("Web server", "127.0.0.1")
+        Dim frmMonitor As New frmMain()
+        logsDB.LoadLogData(frmMonitor.lstHosts, 3, False, frmMonitor.chtGraph)
+        ' Under Mono a list item can be selected only once the list has its handle.
+        Assert.NotEqual(IntPtr.Zero, frmMonitor.lstHosts.Handle)
+        frmMonitor.lstHosts.Items(0).Selected = True
+
+        ' The edit dialog is modal: the user's edit is made from another thread once it shows.
+        Dim thdEdit As New Thread(
+            Sub()
+                Dim frmEdit As frmHost = Nothing
+                Dim stpWait As Stopwatch = Stopwatch.StartNew()
+                Do Until (frmEdit IsNot Nothing AndAlso frmEdit.Visible) Or stpWait.Elapsed.TotalSeconds > 30
+                    Thread.Sleep(100)
+                    frmEdit = Application.OpenForms.OfType(Of frmHost).FirstOrDefault()
+                Loop
+                frmEdit.Invoke(Sub()
+                                   frmEdit.txtHostName.Text = "127.0.0.2"
+                                   frmEdit.chkActive.Checked = False
+                                   frmEdit.butSave.PerformClick()
+                               End Sub)
+            End Sub)
+        thdEdit.IsBackground = True
+        thdEdit.Start()
+        GetType(frmMain).GetMethod("mnuHostsContextEdit_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frmMonitor, {Nothing, EventArgs.Empty})
+
+        Assert.Equal(0, Query("SELECT * FROM tblHosts WHERE hstEnabled=1").Rows.Count)
+        Assert.Equal("127.0.0.2", logsDB.GetRecordStringFromID("tblHosts", "hstID", lngHost, "hstHostName", False))
+    End Sub
+
+    <Fact>
+    Public Sub SavedSettingIsTheOneTheProgramReads()
+        Dim frmOptions As New frmSettings()
+        frmOptions.Show()
+        Try
+            frmOptions.numCheckInterval.Value = 45
+            frmOptions.butSave.PerformClick()
+
+            Assert.Equal(45, Settings.CheckInterval)
+            Assert.False(frmOptions.Visible)
+            Assert.Equal(ConnectionState.Open, logsDB.DatabaseState)
+        Finally
+            Settings.CheckInterval = 60
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DatabaseThatCannotBeCreatedKeepsTheSettingsOpen()
+        Dim strDatabase As String = Settings.Database
+        Dim frmOptions As New frmSettings()
+        frmOptions.Show()
+        frmOptions.txtDatabase.Text = IO.Path.Combine(IO.Path.GetTempPath(), "no-such-folder", "sonar.db")
+        AnswerMessageBoxes(3)
+        frmOptions.butSave.PerformClick()
+
+        Assert.True(frmOptions.Visible)
+        Assert.NotEqual(ConnectionState.Open, logsDB.DatabaseState)
+        frmOptions.Close()
+        Settings.Database = strDatabase
+    End Sub
+
+    <Fact>
+    Public Sub MainWindowStartsMinimisedOrInItsSavedState()
+        Try
+            Settings.AlwaysMinimise = True
+            Assert.Equal(FormWindowState.Minimized, New frmMain().WindowState)
+
+            Settings.AlwaysMinimise = False
+            Settings.frmMain_WindowState = FormWindowState.Maximized
+            Assert.Equal(FormWindowState.Maximized, New frmMain().WindowState)
+        Finally
+            Settings.AlwaysMinimise = False
+            Settings.frmMain_WindowState = FormWindowState.Normal
+        End Try
+    End Sub
+
 End Class
