@@ -32,6 +32,27 @@ Public Class CheckTests
         Return NotificationEmail
     End Function
 
+    ''' <summary>
+    ''' Starts a check with actStart and waits until the program's completion handler has run.
+    ''' As on the program's UI thread, the check's completion is handled through the message loop.
+    ''' </summary>
+    Private Sub RunCheck(actStart As Action)
+        Dim ctxTest As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        Dim bolDone As Boolean = False
+        Dim hdlDone As ComponentModel.RunWorkerCompletedEventHandler = Sub() bolDone = True
+        AddHandler _frmMain.bgwCheckHosts.RunWorkerCompleted, hdlDone
+        Try
+            actStart()
+            PumpUntil(Function() bolDone)
+        Finally
+            RemoveHandler _frmMain.bgwCheckHosts.RunWorkerCompleted, hdlDone
+            ' The completion restarts the auto-check timer; it must not tick into later tests.
+            _frmMain.timCheck.Enabled = False
+            Threading.SynchronizationContext.SetSynchronizationContext(ctxTest)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub CheckPingsEnabledHostsAndSkipsNamelessOnes()
         NewDatabase()
@@ -39,14 +60,7 @@ Public Class CheckTests
         Dim lngDisabled As Long = AddHost("Disabled", "127.0.0.2", False)
         AddHost("Nameless", "")
 
-        ' As on the program's UI thread, the check's completion is handled through the message loop.
-        Dim ctxTest As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
-        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
-        Dim bolDone As Boolean = False
-        AddHandler _frmMain.bgwCheckHosts.RunWorkerCompleted, Sub() bolDone = True
-        _frmMain.bgwCheckHosts.RunWorkerAsync()
-        PumpUntil(Function() bolDone)
-        Threading.SynchronizationContext.SetSynchronizationContext(ctxTest)
+        RunCheck(AddressOf _frmMain.bgwCheckHosts.RunWorkerAsync)
 
         Dim tblLogs As DataTable = Query("SELECT logHstID, logSuccess FROM tblLogs")
         Assert.Equal(1, tblLogs.Rows.Count)
@@ -129,6 +143,63 @@ Public Class CheckTests
         Finally
             Settings.DiscordSend = False
             Settings.DiscordURL = ""
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ToggledOffHostIsSkippedByTheCheckAndToggledOnAgainIsChecked()
+        NewDatabase()
+        Dim lngLoopback As Long = AddHost("Loopback", "127.0.0.1")
+        Dim lngToggled As Long = AddHost("Toggled", "127.0.0.2")
+        ' As on screen, the list has its window: Mono keeps no selection in a list without one.
+        Assert.NotEqual(IntPtr.Zero, _frmMain.lstHosts.Handle)
+        logsDB.LoadLogData(_frmMain.lstHosts, Settings.ViewMode, False, _frmMain.chtGraph)
+        _frmMain.lstHosts.Items.Cast(Of ListViewItem).Single(Function(i) CLng(i.Tag) = lngToggled).Selected = True
+
+        _frmMain.mnuHostsContextToggleState.PerformClick()
+        RunCheck(AddressOf _frmMain.bgwCheckHosts.RunWorkerAsync)
+        Assert.Equal({lngLoopback}, Query("SELECT logHstID FROM tblLogs").Rows.Cast(Of DataRow).Select(Function(r) CLng(r(0))).ToArray())
+
+        _frmMain.mnuHostsContextToggleState.PerformClick()
+        RunCheck(AddressOf _frmMain.bgwCheckHosts.RunWorkerAsync)
+        Assert.Equal(1, Query("SELECT logID FROM tblLogs WHERE logHstID = " & lngToggled).Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub TimerStartsTheCheckOnceCheckIntervalSecondsHavePassed()
+        NewDatabase()
+        AddHost("Loopback", "127.0.0.1")
+        Settings.CheckInterval = 2
+        gblSecondsCountCheck = 0
+        Try
+            CallPrivate("timCheck_Tick", _frmMain.timCheck, EventArgs.Empty)
+            Assert.False(_frmMain.bgwCheckHosts.IsBusy)
+
+            RunCheck(Sub() CallPrivate("timCheck_Tick", _frmMain.timCheck, EventArgs.Empty))
+            Assert.Equal(1, Query("SELECT logID FROM tblLogs").Rows.Count)
+        Finally
+            Settings.CheckInterval = 60
+            gblSecondsCountCheck = 0
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CompletedCheckSavesTheGraphPicture()
+        NewDatabase()
+        AddHost("Loopback", "127.0.0.1")
+        Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "sonar-graph-" & Guid.NewGuid().ToString("N") & ".jpg")
+        Settings.ScreenshotGraph = True
+        Settings.ScreenshotFileGraph = strFile
+        Try
+            RunCheck(AddressOf _frmMain.bgwCheckHosts.RunWorkerAsync)
+
+            Using imgGraph As Image = Image.FromFile(strFile)
+                Assert.Equal(Drawing.Imaging.ImageFormat.Jpeg.Guid, imgGraph.RawFormat.Guid)
+            End Using
+        Finally
+            Settings.ScreenshotGraph = False
+            Settings.ScreenshotFileGraph = ""
+            IO.File.Delete(strFile)
         End Try
     End Sub
 
