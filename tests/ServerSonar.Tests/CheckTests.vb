@@ -93,7 +93,7 @@ Public Class CheckTests
     End Sub
 
     <Fact>
-    Public Sub EmailNotificationReachesTheConfiguredServer()
+    Public Sub FailedDiscordSendIsQueuedAloneAndTheEmailStillGoes()
         NewDatabase()
         Dim lsnFree As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         lsnFree.Start()
@@ -105,6 +105,8 @@ Public Class CheckTests
         Settings.EmailPort = intPort
         Settings.EmailAddressFrom = "sonar@example.com"
         Settings.EmailAddressTo = "admin@example.com"
+        Settings.DiscordSend = True
+        Settings.DiscordURL = "http://127.0.0.1:9/webhook"
         Try
             Dim stpWait As Stopwatch = Stopwatch.StartNew()
             Do Until stpWait.Elapsed.TotalSeconds > 10
@@ -119,28 +121,15 @@ Public Class CheckTests
             NotificationEmail = "Web server (127.0.0.1): Connection failed"
             CallPrivate("PerformNotifications")
 
-            Assert.Equal(0, _frmMain.EmailQueueCount())
+            Dim queNotifications As Collections.Queue = GetType(frmMain).GetField("_emailQueue", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(_frmMain)
+            Assert.IsType(Of Discord.DiscordMessage)(queNotifications.Cast(Of Object).Single())
+            Assert.Equal(1, Query("SELECT evtID FROM tblEvents WHERE evtDetail LIKE 'Error sending Discord notification (will be queued%'").Rows.Count)
             Assert.Equal(1, Query("SELECT evtID FROM tblEvents WHERE evtDetail = 'Notification e-mail sent'").Rows.Count)
         Finally
             prcSmtp.Kill()
             prcSmtp.WaitForExit()
             Settings.NotifyByEmail = False
             Settings.EmailPort = 25
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub FailedDiscordSendIsQueued()
-        NewDatabase()
-        Settings.DiscordSend = True
-        Settings.DiscordURL = "http://127.0.0.1:9/webhook"
-        Try
-            NotificationEmail = "Web server (127.0.0.1): Connection failed"
-            CallPrivate("PerformNotifications")
-
-            Assert.Equal(1, _frmMain.EmailQueueCount())
-            Assert.Equal(1, Query("SELECT evtID FROM tblEvents WHERE evtDetail LIKE 'Error sending Discord notification (will be queued%'").Rows.Count)
-        Finally
             Settings.DiscordSend = False
             Settings.DiscordURL = ""
         End Try
