@@ -195,4 +195,18 @@ Public Class GraphTests
         Assert.Equal("Events", _frmMain.butTab2.Text)
     End Sub
 
+    <Fact>
+    Public Sub TypedYAxisMaximumIsTheStoredOne()
+        _frmMain.bolFormIsLoaded = True
+        Try
+            _frmMain.numAxisYMax.Text = "600"
+            ' The box commits typed text as Tab, Enter or leaving it does.
+            GetType(UpDownBase).GetMethod("ValidateEditText", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(_frmMain.numAxisYMax, Nothing)
+
+            Assert.Equal(600, Settings.AxisYMax)
+        Finally
+            Settings.AxisYMax = 0
+        End Try
+    End Sub
+
 End Class
