@@ -1,4 +1,40 @@
+Imports System.Threading
+
 Public Class DatabaseTests
+
+    ''' <summary>
+    ''' Answers the next intCount dialogs from another thread, as the user would: an input box gets
+    ''' the next of strInputs and "OK", a message box "Yes" where it asks and "OK" otherwise.
+    ''' </summary>
+    Private Sub AnswerDialogs(intCount As Integer, ParamArray strInputs As String())
+        Dim queInputs As New Queue(Of String)(strInputs)
+        Dim lstAnswered As New List(Of Form)
+        Dim thdAnswer As New Thread(
+            Sub()
+                Dim stpWait As Stopwatch = Stopwatch.StartNew()
+                Do While intCount > 0 And stpWait.Elapsed.TotalSeconds < 30
+                    For Each frmBox As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                        Dim butAnswer As Button = frmBox.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes")
+                        If butAnswer Is Nothing Then butAnswer = frmBox.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "OK")
+                        ' Mono's InputBox is a plain Form; the program's own forms are all subclasses.
+                        If butAnswer IsNot Nothing AndAlso frmBox.Visible AndAlso Not lstAnswered.Contains(frmBox) AndAlso (frmBox.GetType().Name.Contains("MessageBox") OrElse frmBox.GetType() Is GetType(Form)) Then
+                            lstAnswered.Add(frmBox)
+                            frmBox.Invoke(
+                                Sub()
+                                    For Each txtInput As TextBox In frmBox.Controls.OfType(Of TextBox)
+                                        txtInput.Text = queInputs.Dequeue()
+                                    Next
+                                    butAnswer.PerformClick()
+                                End Sub)
+                            intCount -= 1
+                        End If
+                    Next
+                    Thread.Sleep(100)
+                Loop
+            End Sub)
+        thdAnswer.IsBackground = True
+        thdAnswer.Start()
+    End Sub
 
     <Fact>
     Public Sub NewDatabaseGetsItsTablesAndKeepsAHost()
@@ -27,6 +63,73 @@ Public Class DatabaseTests
         Assert.Equal(1, Query("SELECT * FROM tblHosts").Rows.Count)
         Assert.Equal(0, Query("SELECT * FROM tblLogs").Rows.Count)
         Assert.Equal(0, Query("SELECT * FROM tblEvents").Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub CustomEventIsAddedAndEventsAreRemovedOneThenAll()
+        NewDatabase()
+        logsDB.AddEvent(Now.AddMinutes(-2), "Started")
+        Dim frmMain As New frmMain()
+        Dim strTime As String = SQLDateTime(Now.AddMinutes(-1))
+        Dim fnEvents As Func(Of String()) = Function() Query("SELECT evtTimeDate, evtDetail FROM tblEvents ORDER BY evtID").Rows.Cast(Of DataRow).Select(Function(r) SQLDateTime(CDate(r(0))) & " " & CStr(r(1))).ToArray()
+
+        AnswerDialogs(2, strTime, "Router rebooted")
+        frmMain.mnuToolbarEventAdd.PerformClick()
+        Assert.Equal(2, fnEvents().Length)
+        Assert.Equal(strTime & " Router rebooted", fnEvents()(1))
+
+        ' Under Mono a list keeps a selection only once its window exists, as it does on screen.
+        Assert.NotEqual(IntPtr.Zero, frmMain.lstEvents.Handle)
+        frmMain.lstEvents.Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(1).Text = "Started").Selected = True
+        AnswerDialogs(1)
+        frmMain.mnuEventsContextRemove.PerformClick()
+        Assert.Equal({strTime & " Router rebooted"}, fnEvents())
+
+        AnswerDialogs(2)
+        frmMain.mnuEventsContextRemoveAll.PerformClick()
+        Assert.Empty(fnEvents())
+    End Sub
+
+    <Fact>
+    Public Sub SettingsClearButtonsEmptyTheirTables()
+        NewDatabase()
+        Dim lngHost As Long = AddHost("Loopback", "127.0.0.1")
+        Dim frmOptions As New frmSettings()
+        frmOptions.Show()
+        frmOptions.TabControl1.SelectedTab = frmOptions.TabControl1.TabPages.Cast(Of TabPage).Single(Function(p) p.Contains(frmOptions.butClearLogs))
+
+        ' Before each button a log and an event are added; then the hosts, logs and events left.
+        For Each tplCase In {(frmOptions.butClearLogs, {1, 0, 1}), (frmOptions.butClearEvents, {1, 1, 0}),
+                             (frmOptions.butClearDatabase, {1, 0, 0}), (frmOptions.butClearHosts, {0, 0, 1})}
+            AddLog(lngHost, Now, 5, True)
+            logsDB.AddEvent(Now, "Checked")
+            AnswerDialogs(2)
+            tplCase.Item1.PerformClick()
+            Assert.Equal(tplCase.Item2, {"tblHosts", "tblLogs", "tblEvents"}.Select(Function(t) Query("SELECT * FROM " & t).Rows.Count).ToArray())
+        Next
+        frmOptions.Close()
+    End Sub
+
+    <Fact>
+    Public Sub CompactShrinksTheFileAfterManyDeletedLogs()
+        Dim strFile As String = NewDatabase()
+        Dim lngHost As Long = AddHost("Loopback", "127.0.0.1")
+        Assert.True(logsDB.ExecuteSQL("WITH RECURSIVE n(i) AS (SELECT 1 UNION ALL SELECT i + 1 FROM n WHERE i < 100000) INSERT INTO tblLogs (logHstID, logTimeDate, logLatency, logSuccess) SELECT " & lngHost & ", '2024-01-01 00:00:00', i, 1 FROM n"))
+        Assert.True(logsDB.ExecuteSQL("DELETE FROM tblLogs WHERE logID % 2 = 0"))
+        Dim lngBefore As Long = New IO.FileInfo(strFile).Length
+        Dim frmOptions As New frmSettings()
+        frmOptions.Show()
+        frmOptions.TabControl1.SelectedTab = frmOptions.TabControl1.TabPages.Cast(Of TabPage).Single(Function(p) p.Contains(frmOptions.butCompact))
+
+        AnswerDialogs(1)
+        frmOptions.butCompact.PerformClick()
+
+        Dim lngAfter As Long = New IO.FileInfo(strFile).Length
+        Assert.True(lngAfter < lngBefore * 0.6, lngBefore & " -> " & lngAfter)
+        Assert.Equal("Current database size: " & logsDB.convertBytes(CStr(lngAfter)), frmOptions.lblDBSize.Text)
+        frmOptions.Close()
+        logsDB.DisconnectFromDatabase(False)
+        IO.File.Delete(strFile)
     End Sub
 
 End Class
