@@ -950,6 +950,8 @@ Public Class AccessDatabase
 
             'Compact and repair database
             ExecuteSQL("VACUUM; PRAGMA analysis_limit=2000; pragma optimize;", False)
+            'The vacuumed pages stay in the write-ahead log until a checkpoint writes them back
+            ExecuteSQL("PRAGMA wal_checkpoint(TRUNCATE);", False)
 
             'Get the new file size
             strNewSize = convertBytes(FileSystem.FileLen(varDatabasePath))
