@@ -111,11 +111,11 @@ Public Class DatabaseTests
     End Sub
 
     <Fact>
-    Public Sub CompactShrinksTheFileAfterManyDeletedLogs()
+    Public Sub CompactShrinksTheFileAfterTheLogsAreCleared()
         Dim strFile As String = NewDatabase()
         Dim lngHost As Long = AddHost("Loopback", "127.0.0.1")
-        Assert.True(logsDB.ExecuteSQL("WITH RECURSIVE n(i) AS (SELECT 1 UNION ALL SELECT i + 1 FROM n WHERE i < 100000) INSERT INTO tblLogs (logHstID, logTimeDate, logLatency, logSuccess) SELECT " & lngHost & ", '2024-01-01 00:00:00', i, 1 FROM n"))
-        Assert.True(logsDB.ExecuteSQL("DELETE FROM tblLogs WHERE logID % 2 = 0"))
+        Assert.True(logsDB.ExecuteSQL("WITH RECURSIVE n(i) AS (SELECT 1 UNION ALL SELECT i + 1 FROM n WHERE i < 50000) INSERT INTO tblLogs (logHstID, logTimeDate, logLatency, logSuccess) SELECT " & lngHost & ", '2024-01-01 00:00:00', i, 1 FROM n"))
+        Assert.True(logsDB.ExecuteSQL("DELETE FROM tblLogs"))
         Dim lngBefore As Long = New IO.FileInfo(strFile).Length
         Dim frmOptions As New frmSettings()
         frmOptions.Show()
@@ -125,7 +125,7 @@ Public Class DatabaseTests
         frmOptions.butCompact.PerformClick()
 
         Dim lngAfter As Long = New IO.FileInfo(strFile).Length
-        Assert.True(lngAfter < lngBefore * 0.6, lngBefore & " -> " & lngAfter)
+        Assert.True(lngAfter < lngBefore * 0.1, lngBefore & " -> " & lngAfter)
         Assert.Equal("Current database size: " & logsDB.convertBytes(CStr(lngAfter)), frmOptions.lblDBSize.Text)
         frmOptions.Close()
         logsDB.DisconnectFromDatabase(False)
