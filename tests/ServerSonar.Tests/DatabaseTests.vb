@@ -58,7 +58,15 @@ Public Class DatabaseTests
         CopyHostsOverToNewDB()
 
         Dim strBackup As String = IO.Directory.GetFiles(IO.Path.GetDirectoryName(strFile), "*Migration Backup*.db").Single()
-        Assert.True(New IO.FileInfo(strBackup).LastWriteTime >= Now.AddMinutes(-1))
+        ' The backup holds what was written just before it, still in the live database's log.
+        Dim dbBackup As New SUTMDatabase With {.DatabasePath = strBackup}
+        Assert.True(dbBackup.ConnectToDatabase())
+        Dim dtsBackup As New DataSet
+        Assert.True(dbBackup.OpenRecordSet(dtsBackup, "SELECT logID FROM tblLogs", "logs", False))
+        Assert.True(dbBackup.OpenRecordSet(dtsBackup, "SELECT evtID FROM tblEvents", "events", False))
+        Assert.Equal(1, dtsBackup.Tables("logs").Rows.Count)
+        Assert.Equal(1, dtsBackup.Tables("events").Rows.Count)
+        dbBackup.DisconnectFromDatabase()
         IO.File.Delete(strBackup)
         Assert.Equal(1, Query("SELECT * FROM tblHosts").Rows.Count)
         Assert.Equal(0, Query("SELECT * FROM tblLogs").Rows.Count)
