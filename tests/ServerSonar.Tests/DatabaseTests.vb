@@ -1,40 +1,4 @@
-Imports System.Threading
-
 Public Class DatabaseTests
-
-    ''' <summary>
-    ''' Answers the next intCount dialogs from another thread, as the user would: an input box gets
-    ''' the next of strInputs and "OK", a message box "Yes" where it asks and "OK" otherwise.
-    ''' </summary>
-    Private Sub AnswerDialogs(intCount As Integer, ParamArray strInputs As String())
-        Dim queInputs As New Queue(Of String)(strInputs)
-        Dim lstAnswered As New List(Of Form)
-        Dim thdAnswer As New Thread(
-            Sub()
-                Dim stpWait As Stopwatch = Stopwatch.StartNew()
-                Do While intCount > 0 And stpWait.Elapsed.TotalSeconds < 30
-                    For Each frmBox As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                        Dim butAnswer As Button = frmBox.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes")
-                        If butAnswer Is Nothing Then butAnswer = frmBox.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "OK")
-                        ' Mono's InputBox is a plain Form; the program's own forms are all subclasses.
-                        If butAnswer IsNot Nothing AndAlso frmBox.Visible AndAlso Not lstAnswered.Contains(frmBox) AndAlso (frmBox.GetType().Name.Contains("MessageBox") OrElse frmBox.GetType() Is GetType(Form)) Then
-                            lstAnswered.Add(frmBox)
-                            frmBox.Invoke(
-                                Sub()
-                                    For Each txtInput As TextBox In frmBox.Controls.OfType(Of TextBox)
-                                        txtInput.Text = queInputs.Dequeue()
-                                    Next
-                                    butAnswer.PerformClick()
-                                End Sub)
-                            intCount -= 1
-                        End If
-                    Next
-                    Thread.Sleep(100)
-                Loop
-            End Sub)
-        thdAnswer.IsBackground = True
-        thdAnswer.Start()
-    End Sub
 
     <Fact>
     Public Sub NewDatabaseGetsItsTablesAndKeepsAHost()

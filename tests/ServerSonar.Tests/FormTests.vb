@@ -19,29 +19,6 @@ Public Class FormTests
         SynchronizationContext.SetSynchronizationContext(_ctxTest)
     End Sub
 
-    ''' <summary>
-    ''' Answers the message boxes a background worker shows: "Yes" where it asks, "OK" otherwise.
-    ''' </summary>
-    Private Sub AnswerMessageBoxes(intCount As Integer)
-        Dim thdAnswer As New Thread(
-            Sub()
-                Dim stpWait As Stopwatch = Stopwatch.StartNew()
-                Do While intCount > 0 And stpWait.Elapsed.TotalSeconds < 30
-                    For Each frmBox As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                        Dim butAnswer As Button = frmBox.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes")
-                        If butAnswer Is Nothing Then butAnswer = frmBox.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "OK")
-                        If butAnswer IsNot Nothing AndAlso frmBox.Visible AndAlso frmBox.GetType().Name.Contains("MessageBox") Then
-                            frmBox.Invoke(Sub() butAnswer.PerformClick())
-                            intCount -= 1
-                        End If
-                    Next
-                    Thread.Sleep(100)
-                Loop
-            End Sub)
-        thdAnswer.IsBackground = True
-        thdAnswer.Start()
-    End Sub
-
     <Fact>
     Public Sub SavedHostIsTheRowTheCheckReads()
         logsDB.hostAdd()
@@ -83,7 +60,7 @@ Public Class FormTests
         Dim frmSweep As New frmPingSweep()
         frmSweep.Show()
         frmSweep.chkResolve.Checked = False
-        AnswerMessageBoxes(3)
+        AnswerDialogs(3)
         frmSweep.butScan.PerformClick()
         PumpUntil(Function() frmSweep.butScan.Text = "Scan")
         Dim strFound As String() = frmSweep.lstIPAddresses.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).Distinct().ToArray()
@@ -103,7 +80,7 @@ Public Class FormTests
 
         Dim frmOptions As New frmSettings()
         frmOptions.Show()
-        AnswerMessageBoxes(2)
+        AnswerDialogs(2)
         Dim ctlPage As Control = frmOptions.butClean
         Do Until TypeOf ctlPage Is TabPage
             ctlPage = ctlPage.Parent
@@ -170,7 +147,7 @@ Public Class FormTests
         Dim frmOptions As New frmSettings()
         frmOptions.Show()
         frmOptions.txtDatabase.Text = IO.Path.Combine(IO.Path.GetTempPath(), "no-such-folder", "sonar.db")
-        AnswerMessageBoxes(3)
+        AnswerDialogs(3)
         frmOptions.butSave.PerformClick()
 
         Assert.True(frmOptions.Visible)

@@ -1,4 +1,3 @@
-Imports System.Threading
 Imports System.Windows.Forms.DataVisualization.Charting
 
 ''' <summary>
@@ -42,33 +41,6 @@ Public Class GraphTests
         frmDefault.LoadData()
         Return frmDefault
     End Function
-
-    ''' <summary>
-    ''' Answers the dialogs the menu items show: "Yes" or "OK" in a message box, and strSaveAs as
-    ''' the file name in a save dialog.
-    ''' </summary>
-    Private Sub AnswerDialogs(intCount As Integer, Optional strSaveAs As String = "")
-        Dim thdAnswer As New Thread(
-            Sub()
-                Dim stpWait As Stopwatch = Stopwatch.StartNew()
-                Do While intCount > 0 And stpWait.Elapsed.TotalSeconds < 30
-                    For Each frmBox As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                        Dim butAnswer As Button = frmBox.Controls.OfType(Of Button).FirstOrDefault(Function(b) {"Yes", "OK", "Save"}.Contains(b.Text.Replace("&", "")))
-                        If butAnswer IsNot Nothing AndAlso frmBox.Visible AndAlso (frmBox.GetType().Name.Contains("MessageBox") OrElse frmBox.GetType().Name = "DialogForm") Then
-                            frmBox.Invoke(
-                                Sub()
-                                    If butAnswer.Text = "Save" Then frmBox.Controls.OfType(Of ComboBox).Single(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = strSaveAs
-                                    butAnswer.PerformClick()
-                                End Sub)
-                            intCount -= 1
-                        End If
-                    Next
-                    Thread.Sleep(100)
-                Loop
-            End Sub)
-        thdAnswer.IsBackground = True
-        thdAnswer.Start()
-    End Sub
 
     ''' <summary>
     ''' Selects one host as a click in the list does. Mono keeps a list's selection only once the

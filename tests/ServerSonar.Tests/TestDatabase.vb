@@ -46,4 +46,43 @@ Friend Module TestDatabase
         Return dtsData.Tables("theData")
     End Function
 
+    ''' <summary>
+    ''' Answers the next intCount dialogs from another thread, as the user would: a message box
+    ''' "Yes" where it asks and "OK" otherwise, an input box the next of strInputs and "OK", a save
+    ''' dialog the next of strInputs as its file name and "Save".
+    ''' </summary>
+    Friend Sub AnswerDialogs(intCount As Integer, ParamArray strInputs As String())
+        Dim queInputs As New Queue(Of String)(strInputs)
+        Dim lstAnswered As New List(Of Form)
+        Dim thdAnswer As New Threading.Thread(
+            Sub()
+                Dim stpWait As Stopwatch = Stopwatch.StartNew()
+                Do While intCount > 0 And stpWait.Elapsed.TotalSeconds < 30
+                    For Each frmBox As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                        Dim butAnswer As Button = frmBox.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes")
+                        If butAnswer Is Nothing Then butAnswer = frmBox.Controls.OfType(Of Button).FirstOrDefault(Function(b) {"OK", "Save"}.Contains(b.Text.Replace("&", "")))
+                        ' Mono's InputBox is a plain Form and its file dialog a DialogForm; the program's own forms are all subclasses.
+                        If butAnswer IsNot Nothing AndAlso frmBox.Visible AndAlso Not lstAnswered.Contains(frmBox) AndAlso (frmBox.GetType().Name.Contains("MessageBox") OrElse frmBox.GetType() Is GetType(Form) OrElse frmBox.GetType().Name = "DialogForm") Then
+                            lstAnswered.Add(frmBox)
+                            frmBox.Invoke(
+                                Sub()
+                                    If butAnswer.Text = "Save" Then
+                                        frmBox.Controls.OfType(Of ComboBox).Single(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = queInputs.Dequeue()
+                                    Else
+                                        For Each txtInput As TextBox In frmBox.Controls.OfType(Of TextBox)
+                                            txtInput.Text = queInputs.Dequeue()
+                                        Next
+                                    End If
+                                    butAnswer.PerformClick()
+                                End Sub)
+                            intCount -= 1
+                        End If
+                    Next
+                    Threading.Thread.Sleep(100)
+                Loop
+            End Sub)
+        thdAnswer.IsBackground = True
+        thdAnswer.Start()
+    End Sub
+
 End Module
