@@ -857,7 +857,7 @@ LogInsert:
     ''' </summary>
     ''' <param name="sender">Standard Click Sender</param>
     ''' <param name="e">Standard Click EventArgs</param>
-    Private Sub numAxisYMax_TextChanged(sender As Object, e As EventArgs) Handles numAxisYMax.TextChanged, numAxisYMax.ValueChanged
+    Private Sub numAxisYMax_TextChanged(sender As Object, e As EventArgs) Handles numAxisYMax.TextChanged
 
         'We ignore errors because sometimes when e.g. the hamachi adapter is uninstalled it will throw an error.
         On Error Resume Next
@@ -868,11 +868,12 @@ LogInsert:
             Exit Sub
         End If
 
-        'Get the new value
-        My.Settings.AxisYMax = numAxisYMax.Value
+        'Get the new value from the text the box shows, as Mono commits typed text to Value only now and then
+        Dim intAxisYMax As Integer = Math.Max(numAxisYMax.Minimum, Math.Min(numAxisYMax.Maximum, Val(numAxisYMax.Text)))
+        My.Settings.AxisYMax = intAxisYMax
 
         'Update the axis label
-        If numAxisYMax.Value = 0 Then
+        If intAxisYMax = 0 Then
             lblAxisY.Text = "(auto)"
         Else
             lblAxisY.Text = "ms"

@@ -38,19 +38,21 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub numAxisYMin_TextChanged(sender As System.Object, e As System.EventArgs) Handles numAxisYMin.TextChanged, numAxisYMin.ValueChanged
+    Private Sub numAxisYMin_TextChanged(sender As System.Object, e As System.EventArgs) Handles numAxisYMin.TextChanged
 
         On Error Resume Next
 
         If bolFormIsLoaded = True Then
             ' important to ensure form is loaded to avoid
             ' circular reference
-            My.Settings.AxisYMin = Convert.ToInt32(numAxisYMin.Value)
+            ' the number the box shows, as Mono commits typed text to Value only now and then
+            Dim intAxisYMin As Integer = Math.Max(numAxisYMin.Minimum, Math.Min(numAxisYMin.Maximum, Val(numAxisYMin.Text)))
+            My.Settings.AxisYMin = intAxisYMin
 
             ' A minimum of 0 means automatic scaling. Any other minimum clears zero-based mode,
             ' and zero-based mode forces the minimum back to 0. Each handler only triggers the
             ' other in the state that ends the exchange, so they do not loop.
-            If numAxisYMin.Value = 0 Then
+            If intAxisYMin = 0 Then
                 ' auto mode
 
                 If My.Settings.GraphZeroBased = True Then

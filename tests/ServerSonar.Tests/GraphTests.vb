@@ -171,9 +171,10 @@ Public Class GraphTests
     Public Sub TypedYAxisMaximumIsTheStoredOne()
         _frmMain.bolFormIsLoaded = True
         Try
-            _frmMain.numAxisYMax.Text = "600"
-            ' The box commits typed text as Tab, Enter or leaving it does.
-            GetType(UpDownBase).GetMethod("ValidateEditText", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(_frmMain.numAxisYMax, Nothing)
+            ' Typed one character at a time and left by Tab, which commits nothing under Mono.
+            For Each strTyped In {"6", "60", "600"}
+                _frmMain.numAxisYMax.Text = strTyped
+            Next
 
             Assert.Equal(600, Settings.AxisYMax)
         Finally
