@@ -266,6 +266,8 @@ Public Class AccessDatabase
                 Next
             End With
 
+            blnReturn = True
+
             objAdapter = Nothing
             objCommand = Nothing
 
@@ -756,8 +758,11 @@ Public Class AccessDatabase
         Try
             blnReturn = False
 
-            'Generate the SQL
-            strSQL = "ALTER TABLE [" & theTableName & "] ALTER [" & theFieldName & "] " & theNewDataType & ""
+            'Generate the SQL: SQLite alters no column type, so the values move to a new column that takes the old name
+            strSQL = "ALTER TABLE [" & theTableName & "] ADD [" & theFieldName & "_new] " & theNewDataType & "; " &
+                "UPDATE [" & theTableName & "] SET [" & theFieldName & "_new] = [" & theFieldName & "]; " &
+                "ALTER TABLE [" & theTableName & "] DROP [" & theFieldName & "]; " &
+                "ALTER TABLE [" & theTableName & "] RENAME [" & theFieldName & "_new] TO [" & theFieldName & "]"
             objCommand.CommandText = strSQL
             'Execute the non query
             objCommand.ExecuteNonQuery()
@@ -885,8 +890,8 @@ Public Class AccessDatabase
         Try
             blnReturn = False
 
-            'Generate the SQL
-            strSQL = "CREATE TABLE [" & theTableName & "]"
+            'Generate the SQL: SQLite needs a column, so the table starts with its key and AddField adds the rest
+            strSQL = "CREATE TABLE [" & theTableName & "] ([ID] INTEGER PRIMARY KEY)"
             objCommand.CommandText = strSQL
 
             'Execute the non query
@@ -949,14 +954,14 @@ Public Class AccessDatabase
             strOriginalSize = convertBytes(FileSystem.FileLen(varDatabasePath))
 
             'Compact and repair database
-            ExecuteSQL("VACUUM; PRAGMA analysis_limit=2000; pragma optimize;", False)
+            blnReturn = ExecuteSQL("VACUUM; PRAGMA analysis_limit=2000; pragma optimize;", displayMessageBoxes)
             'The vacuumed pages stay in the write-ahead log until a checkpoint writes them back
             ExecuteSQL("PRAGMA wal_checkpoint(TRUNCATE);", False)
 
             'Get the new file size
             strNewSize = convertBytes(FileSystem.FileLen(varDatabasePath))
 
-            If displayMessageBoxes = True Then
+            If displayMessageBoxes = True And blnReturn = True Then
                 MsgBox("Database successfully vacuumed." & vbNewLine & vbNewLine _
                        & "Original Size: " & strOriginalSize & vbNewLine _
                        & "New Size: " & strNewSize, vbInformation)

@@ -83,6 +83,23 @@ Public Class DatabaseTests
     End Sub
 
     <Fact>
+    Public Sub TableAndFieldHelpersChangeTheSchemaAndListsLoad()
+        NewDatabase()
+        AddHost("Loopback", "127.0.0.1")
+
+        Assert.True(logsDB.AddTable("tblNotes", False))
+        Assert.True(logsDB.AddField("tblNotes", "ntsCount", "TEXT", False, False))
+        Assert.True(logsDB.ExecuteSQL("INSERT INTO tblNotes (ntsCount) VALUES ('42')"))
+        Assert.True(logsDB.EditFieldDataType("tblNotes", "ntsCount", "INTEGER", False))
+        Assert.Equal("integer", CStr(Query("SELECT typeof(ntsCount) FROM tblNotes").Rows(0)(0)))
+        Assert.Equal(42L, CLng(Query("SELECT ntsCount FROM tblNotes").Rows(0)(0)))
+
+        Dim cboHosts As New ComboBox()
+        Assert.True(logsDB.LoadDataIntoList(cboHosts, "SELECT hstHostName FROM tblHosts", False))
+        Assert.Equal({"127.0.0.1"}, cboHosts.Items.Cast(Of Object).Select(Function(o) CStr(o)).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub CompactShrinksTheFileAfterTheLogsAreCleared()
         Dim strFile As String = NewDatabase()
         Dim lngHost As Long = AddHost("Loopback", "127.0.0.1")
@@ -99,6 +116,11 @@ Public Class DatabaseTests
         Dim lngAfter As Long = New IO.FileInfo(strFile).Length
         Assert.True(lngAfter < lngBefore * 0.1, lngBefore & " -> " & lngAfter)
         Assert.Equal("Current database size: " & logsDB.convertBytes(CStr(lngAfter)), frmOptions.lblDBSize.Text)
+        ' While a check's transaction is open VACUUM cannot run, and the compact says it failed.
+        Assert.True(logsDB.ExecuteSQL("BEGIN TRANSACTION"))
+        Assert.False(logsDB.CompactDatabase(False))
+        Assert.True(logsDB.ExecuteSQL("COMMIT TRANSACTION"))
+        Assert.True(logsDB.CompactDatabase(False))
         frmOptions.Close()
         logsDB.DisconnectFromDatabase(False)
         IO.File.Delete(strFile)
