@@ -254,6 +254,10 @@ Partial Public Class SUTMDatabase
             dtsHosts = Nothing
             dtsLogs = Nothing
 
+            ' A host whose clean failed part-way still has its builder, adapter and command open
+            cmb?.Dispose()
+            adpMain?.Dispose()
+            cmdUpdate?.Dispose()
             cmb = Nothing
             adpMain = Nothing
             cmdUpdate = Nothing
@@ -1483,7 +1487,7 @@ Partial Public Class SUTMDatabase
                                 "       TheFailureLast As [Last Fail], " &
                                 "       Sum(TheJitter) / (Count(MainTable.logID)-1) As Jitter " &
                             "FROM " &
-                            "(Select *, Abs(Abs(Lag(logLatency) OVER (PARTITION BY logHstID, logSuccess)) - Abs(logLatency)) As TheJitter FROM tblLogs) As MainTable " &
+                            "(Select *, Abs(Abs(Lag(logLatency) OVER (PARTITION BY logHstID, logSuccess ORDER BY logID)) - Abs(logLatency)) As TheJitter FROM tblLogs) As MainTable " &
                             "LEFT JOIN  " &
                             " (Select FailureTable.logHstID, " &
                             "          Max(FailureTable.logTimeDate) As TheFailureLast, " &
@@ -1959,7 +1963,7 @@ Partial Public Class SUTMDatabase
             End If
 
             If Not bolhasJitter Then
-                strSQL = "SELECT hstID, hstDescription, hstHostName, hstEnabled, Min(MainTable.logLatency) As Min, Max(MainTable.logLatency) As Max, Avg(MainTable.logLatency) As Avg, Count(MainTable.logID) As [SuccessCount] FROM tblHosts " & strLastFilterSQL & "LEFT JOIN tblLogs AS MainTable ON tblHosts.hstID = MainTable.logHstID AND MainTable.logSuccess=1 GROUP BY MainTable.logHstID ORDER BY hstDescription"
+                strSQL = "SELECT hstID, hstDescription, hstHostName, hstEnabled, Min(MainTable.logLatency) As Min, Max(MainTable.logLatency) As Max, Avg(MainTable.logLatency) As Avg, Count(MainTable.logID) As [SuccessCount] FROM tblHosts LEFT JOIN tblLogs AS MainTable ON tblHosts.hstID = MainTable.logHstID AND MainTable.logSuccess=1 " & Replace(strLastOnlyFilterSQL, "tblLogs", "MainTable") & " GROUP BY tblHosts.hstID ORDER BY hstDescription"
             End If
 
             cmdMain.CommandText = strSQL
@@ -1970,26 +1974,27 @@ Partial Public Class SUTMDatabase
 
             For lngX = 0 To adoData.Tables("theData").Rows.Count - 1
                 With adoData.Tables("theData").Rows(lngX)
-                    ' Failure count and latest failure time for one host within the filter.
+                    ' Failure count and latest failure time for one host within the filter. With no
+                    ' GROUP BY there is always one row, a count of 0 when the host has no failures.
                     strSQLFail = "SELECT logHstID, Max(logTimeDate) As [Last Fail], Count(logID) As [FailCount] " &
-                                        "FROM tblLogs WHERE (logHstID=" & .Item("hstID") & ") AND (logSuccess=0) " & strLastOnlyFilterSQL &
-                                        "GROUP BY logHstID"
+                                        "FROM tblLogs WHERE (logHstID=" & .Item("hstID") & ") AND (logSuccess=0) " & strLastOnlyFilterSQL
                     cmdFail.CommandText = strSQLFail
                     adpFail.SelectCommand = cmdFail
+                    adoFail.Clear()
                     adpFail.Fill(adoFail, "theData")
 
                     ' As in the summary query, Max(logID) being the only aggregate makes Last and
-                    ' Last Success come from the host's newest log in range.
+                    ' Last Success come from the host's newest log in range (NULL with no log).
                     strSQLLast = "SELECT logHstID, " &
                                                 "    Max(logID) As TheLastLogID, " &
                                                 "    logTimeDate As TheLastTimeDate, " &
                                                 "    logLatency As [Last], " &
                                                 "    logSuccess As [Last Success] " &
-                                    "FROM tblLogs WHERE (logHstID=" & .Item("hstID") & ") " & strLastOnlyFilterSQL &
-                                    "GROUP BY logHstID"
+                                    "FROM tblLogs WHERE (logHstID=" & .Item("hstID") & ") " & strLastOnlyFilterSQL
 
                     cmdLast.CommandText = strSQLLast
                     adpLast.SelectCommand = cmdLast
+                    adoLast.Clear()
                     adpLast.Fill(adoLast, "theData")
 
                     itmItems(lngX) = New ListViewItem
@@ -2061,7 +2066,7 @@ Partial Public Class SUTMDatabase
 
                         intTotal = intSuccessCount + intFailCount
 
-                        If IsDBNull(.Item("SuccessCount")) And IsDBNull(adoFail.Tables("theData").Rows(0)("FailCount")) Then
+                        If intTotal = 0 Then
                             itmItems(lngX).SubItems.Add("")
                         Else
                             dblPacketLoss = (intFailCount / intTotal) * 100

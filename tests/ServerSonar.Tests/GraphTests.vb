@@ -91,6 +91,19 @@ Public Class GraphTests
     End Sub
 
     <Fact>
+    Public Sub PerHostSummaryGivesEachHostItsOwnFigures()
+        AddHost("Gamma", "127.0.0.3")
+        Dim fnRows As Func(Of String()) = Function() _frmMain.lstHosts.Items.Cast(Of ListViewItem).Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))).ToArray()
+        logsDB.LoadLogData(_frmMain.lstHosts, 3, False, _frmMain.chtGraph)
+        Dim strSummary As String() = fnRows()
+
+        logsDB.LoadLogDataIntoListView2(_frmMain.lstHosts, logsDB.GetSQLFilterString(3, SUTMDatabase.sqlFilterType.filterDUPE), _frmMain.chtGraph, False, displayErrorMessage:=False)
+
+        Assert.Equal(strSummary.Take(2), fnRows().Take(2))
+        Assert.Equal("Gamma|127.0.0.3|||||||", fnRows()(2))
+    End Sub
+
+    <Fact>
     Public Sub DeletingLogsThenAHostAsksAndRemovesTheirRows()
         Dim frmShown As frmMain = LoadedMain()
         SelectHost(frmShown, 1)
