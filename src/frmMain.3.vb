@@ -263,6 +263,9 @@ Partial Public Class frmMain
                             ' its host. The timeout is in milliseconds.
                             PingClient.SendAsync(Hosts.Tables("theData").Rows(lngHost).Item("hstHostName").ToString, lngTOms, Hosts.Tables("theData").Rows(lngHost).Item("hstID"))
                         Catch ex As Exception
+                            ' A ping that could not start (a name that does not resolve) never
+                            ' completes, so it counts as finished here, as a skipped host does.
+                            Interlocked.Increment(_intThreadCount)
                             logsDB.AddEvent(Now(), "Error performing host check for '" + Hosts.Tables("theData").Rows(lngHost).Item("hstHostName").ToString + "': " & ex.Message, logsDB.EventType.TypeError, False)
                         End Try
                     Else
@@ -396,6 +399,7 @@ Partial Public Class frmMain
 
         Finally
             msg = Nothing
+            SMTP.Dispose()
             SMTP = Nothing
         End Try
 

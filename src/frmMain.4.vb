@@ -30,13 +30,11 @@ Partial Public Class frmMain
             Dim intCounter As Integer = 0
 
             ' This sits above the label, so a host counts once towards progress however many
-            ' retries its insert needs.
-            _intPingProgress += 1
+            ' retries its insert needs. Completions arrive on several threads, hence Interlocked.
+            Interlocked.Increment(_intPingProgress)
 
-LogInsert:
             ' The ID is predicted as the last log ID plus one before the insert runs, and
-            ' BuildNotification receives that prediction. It is worked out again on every
-            ' retry jump, because another insert may have landed in the meantime.
+            ' BuildNotification receives that prediction: it reads only this host's logs below it.
             lngLogID = logsDB.GetLastLogID() + 1
 
             'First insert the log data
@@ -66,6 +64,8 @@ LogInsert:
                 BuildNotification(CLng(e.UserState), lngLogID, False, My.Settings.PingTimeOut, _dtePingTime)
             End If
 
+LogInsert:
+            ' A retry jumps back here, so the notification above is built only once.
             'Execute the SQL without warning of failure.
             If Not logsDB.ExecuteSQL(strSQL, False) Then
 
@@ -468,6 +468,7 @@ LogInsert:
             End If
         End While
 
+        mail.Dispose()
         mail = Nothing
 
     End Sub

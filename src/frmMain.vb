@@ -34,7 +34,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private _FormWindowSettings As New PersistForm(Me)
     Private _intThreadCount As Integer = 0
-    Private _intPingProgress As Double = 0
+    Private _intPingProgress As Integer = 0
     Private _intPingTotal As Double = 0
     Private _dtePingTime As Date
     ''' <summary>

@@ -59,6 +59,8 @@ Public Class CheckTests
         Dim lngLoopback As Long = AddHost("Loopback", "127.0.0.1")
         Dim lngDisabled As Long = AddHost("Disabled", "127.0.0.2", False)
         AddHost("Nameless", "")
+        ' A name that does not resolve fails at once; the batch must not wait out its 60 s for it.
+        AddHost("Unresolvable", "no-such-host.invalid")
 
         RunCheck(AddressOf _frmMain.bgwCheckHosts.RunWorkerAsync)
 
@@ -67,6 +69,8 @@ Public Class CheckTests
         Assert.Equal(lngLoopback, CLng(tblLogs.Rows(0)("logHstID")))
         Assert.Equal(1L, CLng(tblLogs.Rows(0)("logSuccess")))
         Assert.Equal(1, Query("SELECT evtID FROM tblEvents WHERE evtDetail LIKE 'Skipped checking ''Nameless''%'").Rows.Count)
+        Assert.Equal(1, Query("SELECT evtID FROM tblEvents WHERE evtDetail LIKE 'Error performing host check for ''no-such-host.invalid''%'").Rows.Count)
+        Assert.Equal(0, Query("SELECT evtID FROM tblEvents WHERE evtDetail LIKE 'Timeout performing host check%'").Rows.Count)
     End Sub
 
     <Fact>
