@@ -223,13 +223,14 @@ Partial Public Class frmMain
 
         ' Runs on the worker thread until CancelAsync is requested, polling about once a second.
         ' Progress codes: 0 shows the latest readings, 1 means no NIC has been chosen yet, 2 means
-        ' an event was logged and the event list needs reloading.
+        ' an event was logged and the event list needs reloading. The status bar labels belong to
+        ' the UI thread, so the worker changes them through the status bar's Invoke.
         Do While Not bgwNICMonitor.CancellationPending
 
             If My.Settings.NICMonitor Then
 
-                If Not stsBarDown.Visible Then stsBarDown.Visible = True
-                If Not stsBarUp.Visible Then stsBarUp.Visible = True
+                stsStatusbar.Invoke(Sub() If Not stsBarDown.Visible Then stsBarDown.Visible = True)
+                stsStatusbar.Invoke(Sub() If Not stsBarUp.Visible Then stsBarUp.Visible = True)
 
                 ' only read the traffic once a NIC has been set
                 If My.Settings.NIC <> "" Then
@@ -274,17 +275,17 @@ Partial Public Class frmMain
                         End If
 
                         ' set the foreground colour
-                        stsBarDown.ForeColor = ColourGrading.colRed
+                        stsStatusbar.Invoke(Sub() stsBarDown.ForeColor = ColourGrading.colRed)
 
                     Else
                         ' reset the foreground colour
-                        stsBarDown.ForeColor = SystemColors.ControlText
+                        stsStatusbar.Invoke(Sub() stsBarDown.ForeColor = SystemColors.ControlText)
                     End If
 
                 Else
                     ' reset the foreground colour - in case there was a threshold set and 
                     ' the user then deleted the threshold use
-                    stsBarDown.ForeColor = SystemColors.ControlText
+                    stsStatusbar.Invoke(Sub() stsBarDown.ForeColor = SystemColors.ControlText)
                 End If
 
                 If My.Settings.NICULEvent Then
@@ -307,16 +308,16 @@ Partial Public Class frmMain
 
                         End If
 
-                        stsBarUp.ForeColor = ColourGrading.colRed
+                        stsStatusbar.Invoke(Sub() stsBarUp.ForeColor = ColourGrading.colRed)
 
                     Else
                         ' reset the foreground colour
-                        stsBarUp.ForeColor = SystemColors.ControlText
+                        stsStatusbar.Invoke(Sub() stsBarUp.ForeColor = SystemColors.ControlText)
                     End If
                 Else
                     ' reset the foreground colour - in case there was a threshold set and 
                     ' the user then deleted the threshold use
-                    stsBarUp.ForeColor = SystemColors.ControlText
+                    stsStatusbar.Invoke(Sub() stsBarUp.ForeColor = SystemColors.ControlText)
                 End If
 
                 ' has there been any events added so reload events data
@@ -324,8 +325,8 @@ Partial Public Class frmMain
 
             Else
                 ' monitoring is off so hide the labels
-                If stsBarDown.Visible Then stsBarDown.Visible = False
-                If stsBarUp.Visible Then stsBarUp.Visible = False
+                stsStatusbar.Invoke(Sub() If stsBarDown.Visible Then stsBarDown.Visible = False)
+                stsStatusbar.Invoke(Sub() If stsBarUp.Visible Then stsBarUp.Visible = False)
             End If
 
             ' Skipping the sleep after a cancel lets the loop exit and hide the labels without
@@ -338,8 +339,8 @@ Partial Public Class frmMain
         Loop
 
         ' we can now clean up
-        If stsBarDown.Visible Then stsBarDown.Visible = False
-        If stsBarUp.Visible Then stsBarUp.Visible = False
+        stsStatusbar.Invoke(Sub() If stsBarDown.Visible Then stsBarDown.Visible = False)
+        stsStatusbar.Invoke(Sub() If stsBarUp.Visible Then stsBarUp.Visible = False)
 
 
     End Sub

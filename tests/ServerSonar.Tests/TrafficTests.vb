@@ -31,16 +31,22 @@ Public Class TrafficTests
         Settings.NICDLEvent = True
         Settings.NICDLEventThresh = 1
         Settings.NICMonitor = True
+        ' As under a debugger, where a worker that touches the shown window's status bar throws.
+        Control.CheckForIllegalCrossThreadCalls = True
         Try
             Dim intReadings As Integer = 0
             AddHandler frmMain.bgwNICMonitor.ProgressChanged, Sub(s, e) If e.ProgressPercentage = 0 Then intReadings += 1
-            frmMain.bgwNICMonitor.RunWorkerAsync()
+            ' As at start-up, the window's load connects the database and starts the monitor.
+            logsDB.DisconnectFromDatabase(False)
+            frmMain.Show()
             PumpUntil(Function() intReadings >= 5)
             frmMain.bgwNICMonitor.CancelAsync()
             PumpUntil(Function() Not frmMain.bgwNICMonitor.IsBusy)
 
             Assert.Equal(1, Query("SELECT evtID FROM tblEvents WHERE evtDetail LIKE 'NIC download = % MBits'").Rows.Count)
         Finally
+            Control.CheckForIllegalCrossThreadCalls = False
+            frmMain.Close()
             bolSending = False
             thdTraffic.Join()
             udpSink.Close()
