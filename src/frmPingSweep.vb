@@ -16,9 +16,10 @@ Public Class frmPingSweep
     ''' </summary>
     Dim _intThreadCount As Int32 = 0
     ''' <summary>
-    ''' These are Doubles so the progress division is not truncated.
+    ''' The progress is counted with Interlocked, as completions arrive on several threads. VB's /
+    ''' does not truncate the progress division.
     ''' </summary>
-    Dim _intPingProgress As Double = 0
+    Dim _intPingProgress As Int32 = 0
     Dim _intPingTotal As Double = 0
 
     ''' <summary>
@@ -50,7 +51,6 @@ Public Class frmPingSweep
                 MsgBox("File saved successfully.", MsgBoxStyle.Information)
             End If
 
-            _saveHostsToTextFile = True
         Catch ex As Exception
             MsgBox("Error saving hosts to file: " & ex.Message, MsgBoxStyle.Exclamation)
         Finally
@@ -270,7 +270,7 @@ Public Class frmPingSweep
         Try
 
             ' Update the progress by incrementing progress by 1
-            _intPingProgress += 1
+            Interlocked.Increment(_intPingProgress)
 
             ' Reply can be Nothing when the ping did not complete, so only a reply with Success
             ' status adds a host.
@@ -297,7 +297,7 @@ Public Class frmPingSweep
                             dsHosts.Tables("Hosts").Rows.Add(New Object() {e.UserState, strHost})
                         End SyncLock
 
-                        _intCount += 1
+                        Interlocked.Increment(_intCount)
 
                         ' Example: after 64 of 256 replies the percentage is 64 / 256 * 100 = 25.
                         ' The "ip||host" payload is split apart again in
@@ -402,6 +402,7 @@ Public Class frmPingSweep
                 lblFound.Text = "-"
 
                 butScan.Text = "Cancel"
+                bolCancel = False
 
                 ' The checkbox is read once here, so changing it during a scan has no effect on
                 ' that scan.
@@ -416,6 +417,7 @@ Public Class frmPingSweep
             Case "Cancel"
 
                 butScan.Text = "Cancelling..."
+                bolCancel = True
 
             Case Else
                 ' Do nothing whilst we're cancelling the operation
@@ -475,15 +477,15 @@ Public Class frmPingSweep
                 Do While _intThreadCount < MaximumThreads And _intThreadCount < _intPingTotal And _intThreadCount < intThreadCount
                     Thread.Sleep(100)
 
-                    ' Cancellation is signalled only through the button caption, which
-                    ' butScan_Click sets to "Cancelling...". Returning here ends DoWork, and
+                    ' Cancellation is signalled through bolCancel, which butScan_Click sets
+                    ' with the caption "Cancelling...". Returning here ends DoWork, and
                     ' RunWorkerCompleted then puts the caption back to "Scan".
-                    If butScan.Text = "Cancelling..." Then Exit Sub
+                    If bolCancel Then Exit Sub
 
                 Loop
 
 
-                If butScan.Text = "Cancelling..." Then Exit Sub
+                If bolCancel Then Exit Sub
 
             Loop
 

@@ -65,6 +65,7 @@ Public Class FormTests
         PumpUntil(Function() frmSweep.butScan.Text = "Scan")
         Dim strFound As String() = frmSweep.lstIPAddresses.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).Distinct().ToArray()
         Assert.Equal(256, strFound.Length)
+        Assert.Equal("Found 256 hosts", frmSweep.lblFound.Text)
 
         frmSweep.butSave.PerformClick()
         Assert.Equal(strFound.Union({"127.0.0.1"}).OrderBy(Function(a) a).ToArray(), Query("SELECT hstHostName FROM tblHosts").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).OrderBy(Function(a) a).ToArray())
