@@ -11,6 +11,8 @@ Partial Public Class frmMain
             ' separator. The result has no leading dot: for "a.txt", Len is 5, the dot is found at
             ' 2, intStart is 3 and intLength is 5 + 1 - 3 = 3, giving "txt".
             intStart = (InStrRev(strFilePath, ".", Len(strFilePath) - 1)) + 1
+            ' A path with no dot after its last folder separator has no extension.
+            If intStart <= InStrRev(Replace(strFilePath, "\", "/"), "/") + 1 Then Return ""
             intLength = Len(strFilePath) + 1 - intStart
             GetFileExt = Mid(strFilePath, intStart, intLength)
         Catch ex As Exception
@@ -50,11 +52,12 @@ Partial Public Class frmMain
 
     Private Function GetDPI() As Decimal
         ' Create a Graphics object from the form
-        Dim g As Graphics = Me.CreateGraphics()
+        Using g As Graphics = Me.CreateGraphics()
 
 
-        ' The scale is relative to 96 DPI. At 144 DPI it is 1.5 and at 120 DPI it is 1.25.
-        Return CType(g.DpiX / 96, Decimal) ' Most screens are 96 DPI by default
+            ' The scale is relative to 96 DPI. At 144 DPI it is 1.5 and at 120 DPI it is 1.25.
+            Return CType(g.DpiX / 96, Decimal) ' Most screens are 96 DPI by default
+        End Using
 
     End Function
 

@@ -104,6 +104,11 @@ Public Class GraphTests
     End Sub
 
     <Fact>
+    Public Sub GetFileExtTakesTheExtensionOfTheFileNameOnly()
+        Assert.Equal({"jpg", "", ""}, {"/tmp/graph.jpg", "/tmp/graph", "/tmp/my.pictures/graph"}.Select(AddressOf _frmMain.GetFileExt).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub DeletingLogsThenAHostAsksAndRemovesTheirRows()
         Dim frmShown As frmMain = LoadedMain()
         SelectHost(frmShown, 1)
