@@ -13,6 +13,8 @@ Public Class SplitContainerEx
         ' from flickering.
         ResizeRedraw = True
         DoubleBuffered = True
+        ' The base starts at 4; this control's declared default, and its minimum, is 5.
+        SplitterWidth = 5
     End Sub
 
     <DefaultValue(GetType(Integer), "5")>

@@ -7,28 +7,31 @@ Partial Public Class frmSettings
         ' Writes a value named ServerSonar under the current user's Run key, so Windows starts
         ' this executable at that user's logon. The stored path is the current executable, so each
         ' save points the entry at wherever the program now runs from.
-        Dim myShortcut As RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\\Microsoft\\Windows\\CurrentVersion\\Run", True)
-        myShortcut.SetValue("ServerSonar", Application.ExecutablePath.ToString())
+        Using myShortcut As RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\\Microsoft\\Windows\\CurrentVersion\\Run", True)
+            myShortcut.SetValue("ServerSonar", Application.ExecutablePath.ToString())
+        End Using
     End Sub
 
     Private Sub StartupShortcutDelete()
         ' RegistryKey.DeleteValue throws when the value does not exist, so the existence check
         ' must come first.
         If StartupShortcutExists() Then
-            Dim myShortcut As RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\\Microsoft\\Windows\\CurrentVersion\\Run", True)
-            myShortcut.DeleteValue("ServerSonar")
+            Using myShortcut As RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\\Microsoft\\Windows\\CurrentVersion\\Run", True)
+                myShortcut.DeleteValue("ServerSonar")
+            End Using
         End If
     End Sub
 
     Private Function StartupShortcutExists() As Boolean
-        Dim myShortcut As RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\\Microsoft\\Windows\\CurrentVersion\\Run", True)
-        ' GetValue returns Nothing for a missing value, and VB compares Nothing as equal to "", so
-        ' a missing entry reports False.
-        If myShortcut.GetValue("ServerSonar") <> "" Then
-            Return True
-        Else
-            Return False
-        End If
+        Using myShortcut As RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\\Microsoft\\Windows\\CurrentVersion\\Run", True)
+            ' GetValue returns Nothing for a missing value, and VB compares Nothing as equal to "", so
+            ' a missing entry reports False.
+            If myShortcut.GetValue("ServerSonar") <> "" Then
+                Return True
+            Else
+                Return False
+            End If
+        End Using
     End Function
 
     Private Sub loadSettings()
