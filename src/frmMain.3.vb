@@ -383,8 +383,9 @@ Partial Public Class frmMain
 
         Catch ex As Exception
 
-            'Add emails to queue to be tried again when network/Internet available again
-            If (msg IsNot Nothing And My.Settings.NotifyByEmail = True) Then
+            'Add emails to queue to be tried again when network/Internet available again. Only a failed
+            'send is queued: a message whose address was refused could never be sent.
+            If (TypeOf ex Is SmtpException And My.Settings.NotifyByEmail = True) Then
                 msg.Body &= vbCrLf & vbCrLf & "[This message was queued at " + CStr(Now) + " due to initial failure to send]"
                 If _emailQueue.Count >= My.Settings.EmailQueueMax Then
                     _emailQueue.Dequeue()

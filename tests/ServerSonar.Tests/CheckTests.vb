@@ -140,6 +140,26 @@ Public Class CheckTests
     End Sub
 
     <Fact>
+    Public Sub EmailWithARefusedAddressIsReportedAndNotQueued()
+        NewDatabase()
+        Settings.NotifyByEmail = True
+        Settings.EmailSMTPServer = "127.0.0.1"
+        ' Two addresses run together, which no send can ever deliver.
+        Settings.EmailAddressFrom = "sonar@example.comadmin@example.com"
+        Settings.EmailAddressTo = "admin@example.com"
+        Try
+            NotificationEmail = "Web server (127.0.0.1): Connection failed"
+            CallPrivate("PerformNotifications")
+
+            Assert.Empty(GetType(frmMain).GetField("_emailQueue", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(_frmMain))
+            Assert.Equal(1, Query("SELECT evtID FROM tblEvents WHERE evtDetail LIKE 'Error generating notification%'").Rows.Count)
+        Finally
+            Settings.NotifyByEmail = False
+            Settings.EmailAddressFrom = ""
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ToggledOffHostIsSkippedByTheCheckAndToggledOnAgainIsChecked()
         NewDatabase()
         Dim lngLoopback As Long = AddHost("Loopback", "127.0.0.1")
