@@ -1928,9 +1928,6 @@ Partial Public Class SUTMDatabase
 
             Dim strLastFilterSQL As String = Replace(strFilterSQL, "Dupe1", "tblLogs")
             Dim strLastOnlyFilterSQL As String = strLastFilterSQL
-            If strLastFilterSQL <> "" Then
-                strLastFilterSQL = " WHERE (" & strLastFilterSQL & ")"
-            End If
 
             If strLastOnlyFilterSQL <> "" Then
                 strLastOnlyFilterSQL = " And (" & strLastOnlyFilterSQL & ")"

@@ -20,6 +20,12 @@ Public Class CheckTests
         End Set
     End Property
 
+    Private ReadOnly Property EmailQueue As Collections.Queue
+        Get
+            Return GetType(frmMain).GetField("_emailQueue", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(_frmMain)
+        End Get
+    End Property
+
     ''' <summary>
     ''' One ping result as PingResult handles it: the notification is built before the log is stored.
     ''' Returns the notification text it produced.
@@ -125,8 +131,7 @@ Public Class CheckTests
             NotificationEmail = "Web server (127.0.0.1): Connection failed"
             CallPrivate("PerformNotifications")
 
-            Dim queNotifications As Collections.Queue = GetType(frmMain).GetField("_emailQueue", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(_frmMain)
-            Assert.IsType(Of Discord.DiscordMessage)(queNotifications.Cast(Of Object).Single())
+            Assert.IsType(Of Discord.DiscordMessage)(EmailQueue.Cast(Of Object).Single())
             Assert.Equal(1, Query("SELECT evtID FROM tblEvents WHERE evtDetail LIKE 'Error sending Discord notification (will be queued%'").Rows.Count)
             Assert.Equal(1, Query("SELECT evtID FROM tblEvents WHERE evtDetail = 'Notification e-mail sent'").Rows.Count)
         Finally
@@ -151,7 +156,7 @@ Public Class CheckTests
             NotificationEmail = "Web server (127.0.0.1): Connection failed"
             CallPrivate("PerformNotifications")
 
-            Assert.Empty(GetType(frmMain).GetField("_emailQueue", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(_frmMain))
+            Assert.Empty(EmailQueue)
             Assert.Equal(1, Query("SELECT evtID FROM tblEvents WHERE evtDetail LIKE 'Error generating notification%'").Rows.Count)
         Finally
             Settings.NotifyByEmail = False
