@@ -449,7 +449,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub pnlSplit_SplitterMoved_1(sender As Object, e As System.Windows.Forms.SplitterEventArgs) Handles pnlSplit.SplitterMoved
+    Private Sub pnlSplit_SplitterMoved(sender As Object, e As System.Windows.Forms.SplitterEventArgs) Handles pnlSplit.SplitterMoved
 
         ' Errors while saving are ignored here, so dragging the splitter never shows an error.
         On Error Resume Next

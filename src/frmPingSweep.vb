@@ -381,7 +381,7 @@ Public Class frmPingSweep
         My.Settings.Save()
     End Sub
 
-    Private Sub frmMain_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmPingSweep_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
 
         ' dsHosts must have its table before a scan or save touches Tables("Hosts").
         SetupDataset()
@@ -425,7 +425,7 @@ Public Class frmPingSweep
 
     End Sub
 
-    Private Sub bkwIPScan_DoWork_1(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bkwIPScan.DoWork
+    Private Sub bkwIPScan_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bkwIPScan.DoWork
 
         Dim intProcessed As Long = 0
         Dim intThreadCount As Int16 = 0
