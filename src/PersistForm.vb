@@ -9,7 +9,7 @@ Public Class PersistForm
 
 #Region "Private variables and objects"
 
-    Private _strForm As Form
+    Private _frmForm As Form
     ''' <summary>
     ''' Stays False until LoadSettings finishes. LoadStateSetting on its own does not set it, so
     ''' SaveSettings writes nothing for a form that was only given its state. Because LoadSettings
@@ -29,7 +29,7 @@ Public Class PersistForm
         MyBase.New()
 
         'save a reference to the form
-        _strForm = theForm
+        _frmForm = theForm
     End Sub
 
 #End Region
@@ -43,12 +43,12 @@ Public Class PersistForm
         'set property
 
         Get
-            Return _strForm
+            Return _frmForm
 
         End Get
 
         Set(ByVal Value As Form)
-            _strForm = Value
+            _frmForm = Value
         End Set
 
     End Property
@@ -67,7 +67,7 @@ Public Class PersistForm
         'constructor of the form. Since we aren't able to save the state on close, calling this method allows you to save and
         'reload the State in a way that doesn't cause the form to flash; just passing True to LoadSettings would cause the form
         'to flash (but would preserve the State for next time it is started, since we can save it on close)
-        _formStateLoad(_strForm, alwaysMinimise)
+        _formStateLoad(_frmForm, alwaysMinimise)
 
     End Sub
 
@@ -78,9 +78,9 @@ Public Class PersistForm
 
         On Error Resume Next
         'load the height/width of the height for the form
-        _formSizeLoad(_strForm)
+        _formSizeLoad(_frmForm)
         'load the position of the form
-        _formPositionLoad(_strForm)
+        _formPositionLoad(_frmForm)
         'just to make sure the whole form is on screen we will check for off screen and
         'move accordingly
         CheckAndFixFormOffScreen()
@@ -89,7 +89,7 @@ Public Class PersistForm
         'could still be shifting controls around.  Passing True for skipStateLoad will prevent the form from loading and setting the state
         'at that time, but it will be loaded later
         If skipStateLoad = False Then
-            _formStateLoad(_strForm)
+            _formStateLoad(_frmForm)
         End If
 
         'set _bolIsLoaded flag to true so this form's settings may be saved.
@@ -115,11 +115,11 @@ Public Class PersistForm
             ' Position and size are written only while the form is Normal, so a form closed
             ' maximized or minimized keeps its last normal bounds and restores to them. The state
             ' itself is always written.
-            _formPositionSave(_strForm)
+            _formPositionSave(_frmForm)
             ' Each helper catches its own errors and shows a message box, so one failing entry
             ' does not stop the others from being written.
-            _formSizeSave(_strForm)
-            _formStateSave(_strForm)
+            _formSizeSave(_frmForm)
+            _formStateSave(_frmForm)
             If SaveSettingsToDisk = True Then
                 ' Only this call writes to disk. Without True the new values stay in My.Settings
                 ' until something else saves them.
@@ -140,7 +140,7 @@ Public Class PersistForm
 
         'this function determines if the form is off screen or not
 
-        Dim formBounds As New Rectangle(_strForm.Left, _strForm.Top, _strForm.Width, _strForm.Height)
+        Dim formBounds As New Rectangle(_frmForm.Left, _frmForm.Top, _frmForm.Width, _frmForm.Height)
 
         Dim isOnScreen As Boolean = False  'ASSUME NOT ON SCREEN
         For Each s As Screen In System.Windows.Forms.Screen.AllScreens()
@@ -172,10 +172,10 @@ Public Class PersistForm
 
         If Not isFormOnScreen() Then
             'form must be off screen, so move it
-            _strForm.Left = 0
+            _frmForm.Left = 0
             ' Both coordinates reset to (0,0), the top-left of the primary screen. The size is
             ' kept, so a large form can still reach past the right or bottom edge.
-            _strForm.Top = 0
+            _frmForm.Top = 0
         End If
 
     End Sub

@@ -429,7 +429,7 @@ Partial Public Class frmMain
         Dim strPreviousHostname As String
         Dim strPreviousHostDescription As String
         Dim PastRecords As New DataSet
-        Dim lngUpDownTime As Long = 0
+        Dim lngUpDownCount As Long = 0
         Dim strSQL As String
 
         Try
@@ -452,10 +452,10 @@ Partial Public Class frmMain
             ' count ends at 2.
             For p = PastRecords.Tables("theData").Rows.Count - 1 To 0 Step -1
                 If PastRecords.Tables("theData").Rows(p).Item("logSuccess") = 0 Then
-                    lngUpDownTime += 1
+                    lngUpDownCount += 1
                 End If
                 If PastRecords.Tables("theData").Rows(p).Item("logSuccess") = 1 Then
-                    lngUpDownTime = 0
+                    lngUpDownCount = 0
                 End If
             Next p
 
@@ -479,7 +479,7 @@ Partial Public Class frmMain
             ' The current failure joins the run. A current success adds nothing, so the up test
             ' sees only the earlier failures.
             If bolSuccess = False Then
-                lngUpDownTime = lngUpDownTime + 1
+                lngUpDownCount = lngUpDownCount + 1
             End If
 
             Dim strChangeText As String = GetNotificationChangeText(bolSuccess)
@@ -490,9 +490,9 @@ Partial Public Class frmMain
             '(1) if the last status was up and the current status is also up, do nothing
             '(2) if the last status was down and the current status is down, up/down count is incremented
             '(3) if the last status was up and this one is down, the up/down count is reset...
-            '(4) ...unless the up/down count was already being counted (i.e. newUpDownCount > 1)
+            '(4) ...unless the up/down count was already being counted (i.e. lngUpDownCount > 1)
             If bolSuccess <> bolLastStatus And bolSuccess And
-                lngUpDownTime >= My.Settings.PingDownCount Then
+                lngUpDownCount >= My.Settings.PingDownCount Then
 
                 ' Reached only when the previous log failed, this one succeeded, and the failures
                 ' before it had reached PingDownCount, so a shorter outage recovers silently.
@@ -511,13 +511,13 @@ Partial Public Class frmMain
 
                 _strNotificationEmail &= strPreviousHostDescription & " (" & strPreviousHostname & "): " & "Connection " + strChangeText + " (" & CStr(lngLatency) & "ms)"
 
-            ElseIf lngUpDownTime = My.Settings.PingDownCount And bolSuccess = False Then
+            ElseIf lngUpDownCount = My.Settings.PingDownCount And bolSuccess = False Then
 
                 'add extra text if more than one change (if ping down count > 1) so can test easier if it returns up/down/up/down
                 If My.Settings.PingDownCount > 1 Then
                     ' With PingDownCount above 1 the count is appended, e.g. "failed 3 times in a
                     ' row".
-                    strChangeText = strChangeText + " " + CStr(lngUpDownTime) + " times in a row"
+                    strChangeText = strChangeText + " " + CStr(lngUpDownCount) + " times in a row"
                 End If
 
                 ' Reached only when this failure makes the run exactly PingDownCount long, so a

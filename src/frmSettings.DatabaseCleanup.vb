@@ -71,7 +71,7 @@ Partial Public Class frmSettings
         Dim newValue As Integer                 ' average value
         Dim recsRemoved As Long = 0             ' count how many records we remove
         Dim cmd As SQLite.SQLiteCommand     ' db command
-        Dim ds As SQLite.SQLiteDataAdapter  ' the data set
+        Dim adp As SQLite.SQLiteDataAdapter ' the data adapter
         Dim cb As SQLite.SQLiteCommandBuilder ' command builder
         Dim i As Long                           ' generic counter
         Dim recsToProcess As Long               ' how many records we are reducing
@@ -105,7 +105,7 @@ Partial Public Class frmSettings
 
                 ' remove good records
                 BackgroundWorker1.ReportProgress(0, "Initialising host " & index + 1 & " of " & hosts.Tables(0).Rows.Count)
-                ' The command builder derives the UPDATE and DELETE for ds.Update from this
+                ' The command builder derives the UPDATE and DELETE for adp.Update from this
                 ' SELECT, so it has to stay a query on tblLogs alone. Ordering by time then logID
                 ' keeps pairs adjacent and fixed when times tie.
                 strSQL = "SELECT tblLogs.*, logTimeDate, logID FROM (tblLogs) " &
@@ -113,13 +113,13 @@ Partial Public Class frmSettings
                      "ORDER BY logTimeDate, tblLogs.logID;"
                 cmd = New SQLite.SQLiteCommand(strSQL, logsDB.dbCon)
                 cmd.Parameters.AddWithValue("@hstID", hosts.Tables(0).Rows(index)("hstID"))
-                ds = New SQLite.SQLiteDataAdapter()
-                ds.SelectCommand = cmd
-                cb = New SQLite.SQLiteCommandBuilder(ds)
+                adp = New SQLite.SQLiteDataAdapter()
+                adp.SelectCommand = cmd
+                cb = New SQLite.SQLiteCommandBuilder(adp)
                 ' The DataSet is reused across passes; clearing it stops Fill from adding to the
                 ' previous pass's rows.
                 oldResults.Clear()          ' data-set
-                ds.Fill(oldResults, "tblLogs")
+                adp.Fill(oldResults, "tblLogs")
 
                 ' how many records are we processing
                 recsToProcess = oldResults.Tables(0).Rows.Count - 1
@@ -160,10 +160,10 @@ Partial Public Class frmSettings
                 ' delete all the rows that are marked for deletion in the recordset
                 BackgroundWorker1.ReportProgress(50, "Host " & index + 1 & " of " & hosts.Tables(0).Rows.Count & " ... update phase 1")
                 ' Each row is accepted once its command succeeds, so deleted rows leave the table.
-                ds.AcceptChangesDuringUpdate = True
+                adp.AcceptChangesDuringUpdate = True
                 ' Sends one UPDATE per averaged row and one DELETE per removed row inside the open
                 ' transaction.
-                ds.Update(oldResults, "tblLogs")
+                adp.Update(oldResults, "tblLogs")
 
                 ' commit everything
                 logsDB.ExecuteSQL("END TRANSACTION", False)
@@ -173,7 +173,7 @@ Partial Public Class frmSettings
                 ' A new command, adapter and builder are made for each query, so these are
                 ' released after every pass.
                 cb.Dispose()
-                ds.Dispose()
+                adp.Dispose()
                 cmd.Dispose()
 
                 ' if we are cleaning up, get out
@@ -189,11 +189,11 @@ Partial Public Class frmSettings
                          "ORDER BY logTimeDate, tblLogs.logID;"
                 cmd = New SQLite.SQLiteCommand(strSQL, logsDB.dbCon)
                 cmd.Parameters.AddWithValue("@hstID", hosts.Tables(0).Rows(index)("hstID"))
-                ds = New SQLite.SQLiteDataAdapter()
-                ds.SelectCommand = cmd
-                cb = New SQLite.SQLiteCommandBuilder(ds)
+                adp = New SQLite.SQLiteDataAdapter()
+                adp.SelectCommand = cmd
+                cb = New SQLite.SQLiteCommandBuilder(adp)
                 oldResults.Clear()          ' data-set
-                ds.Fill(oldResults, "tblLogs")
+                adp.Fill(oldResults, "tblLogs")
 
                 ' how many records are we processing
                 recsToProcess = oldResults.Tables(0).Rows.Count - 1
@@ -225,8 +225,8 @@ Partial Public Class frmSettings
 
                 ' delete all the marked rows from the recordset
                 BackgroundWorker1.ReportProgress(100, "Host " & index + 1 & " of " & hosts.Tables(0).Rows.Count & " ... update phase 2")
-                ds.AcceptChangesDuringUpdate = True
-                ds.Update(oldResults, "tblLogs")
+                adp.AcceptChangesDuringUpdate = True
+                adp.Update(oldResults, "tblLogs")
 
                 ' commit everything
                 logsDB.ExecuteSQL("END TRANSACTION", False)
@@ -234,7 +234,7 @@ Partial Public Class frmSettings
                 ' release resources
                 BackgroundWorker1.ReportProgress(0, "Host " & index + 1 & " of " & hosts.Tables(0).Rows.Count & " complete")
                 cb.Dispose()
-                ds.Dispose()
+                adp.Dispose()
                 cmd.Dispose()
 
             Next
@@ -254,7 +254,7 @@ Partial Public Class frmSettings
             hosts = Nothing
             oldResults = Nothing
             cb = Nothing
-            ds = Nothing
+            adp = Nothing
             cmd = Nothing
         End Try
 
