@@ -842,7 +842,7 @@ Partial Public Class SUTMDatabase
             'set series properties
             Dim intMaxLatency As Integer = 0
             Dim intMinLatency As Integer = Integer.MaxValue
-            Dim intMaxTimeouts As Integer = 0
+            Dim intSeriesLatency As Integer = 0
             Dim listLookups As New List(Of Series)
             Dim lngTotalPoints As Long = 0
 
@@ -881,16 +881,16 @@ Partial Public Class SUTMDatabase
                             s.XValueType = ChartValueType.DateTime
                         End If
                     Else
-                        ' intMaxTimeouts serves only as a scratch value for each latency series'
+                        ' intSeriesLatency holds each latency series'
                         ' highest Y and then its lowest Y. The running maximum is rounded up and
                         ' the minimum rounded down to multiples of 5. Example: a maximum of 47
                         ' becomes 50 and a minimum of 12 becomes 10. Timeout and event series skip
                         ' this branch, so their height of 1 never sets the primary axis.
-                        intMaxTimeouts = s.Points.FindMaxByValue.YValues(0)
-                        If intMaxTimeouts > intMaxLatency Then intMaxLatency = Math.Ceiling(intMaxTimeouts / 5) * 5 ' round up to the nearest 5.
+                        intSeriesLatency = s.Points.FindMaxByValue.YValues(0)
+                        If intSeriesLatency > intMaxLatency Then intMaxLatency = Math.Ceiling(intSeriesLatency / 5) * 5 ' round up to the nearest 5.
 
-                        intMaxTimeouts = s.Points.FindMinByValue.YValues(0)
-                        If intMaxTimeouts < intMinLatency Then intMinLatency = Math.Floor(intMaxTimeouts / 5) * 5 ' round down to the nearest 5.
+                        intSeriesLatency = s.Points.FindMinByValue.YValues(0)
+                        If intSeriesLatency < intMinLatency Then intMinLatency = Math.Floor(intSeriesLatency / 5) * 5 ' round down to the nearest 5.
 
                         s.YAxisType = AxisType.Primary
                         s.XValueMember = "logTimeDate"
@@ -1370,7 +1370,7 @@ Partial Public Class SUTMDatabase
         Dim strSQL As String = ""
         Dim intMaxItems As Long
 
-        Dim bolReturn As Long = -1
+        Dim lngReturn As Long = -1
         Dim dteLastFail As Date
         Dim bolRedraw As Boolean = False
         Dim bolColourGrade As Boolean = My.Settings.ColourGradeLatency
@@ -1383,11 +1383,10 @@ Partial Public Class SUTMDatabase
         Dim dblR As Double
         Dim dblMOS As Double
         Dim bolhasJitter As Boolean = My.Settings.ShowJitter
-        ' lngPacketSize is the number of MOS rating points taken per percent of packet loss.
-        ' lngPingTimeOut is the effective-latency bound where the penalty slope changes. It is not
-        ' the PingTimeOut setting used for colours.
-        Dim lngPacketSize As Integer = 2 'bytes - icmp packet
-        Dim lngPingTimeOut As Integer = 160 'ms - time out limit for a packet reply to be received. after this time its considered lost. // default  =  256
+        ' intMOSLossPenalty is the number of MOS rating points taken per percent of packet loss.
+        ' intMOSLatencyBound is the effective latency in ms where the penalty slope changes.
+        Dim intMOSLossPenalty As Integer = 2
+        Dim intMOSLatencyBound As Integer = 160
         Dim dblPacketLossPct As Double
 
         If theListView.Items.Count > 0 Then
@@ -1399,7 +1398,7 @@ Partial Public Class SUTMDatabase
         _connectDBObjects(cmdMain, adpMain)
 
         Try
-            bolReturn = 0
+            lngReturn = 0
 
             ' The same filter is rewritten for each subquery alias. Example:
             ' "((([Dupe1].[logTimeDate]) >= ...))" first becomes " WHERE
@@ -1692,13 +1691,13 @@ Partial Public Class SUTMDatabase
                             dblPacketLossPct = (intFailCount / intTotal) * 100
 
                             'get the MOS value
-                            If dblR < lngPingTimeOut Then
+                            If dblR < intMOSLatencyBound Then
                                 dblMOS = 93.2 - (dblR / 40)
                             Else
                                 dblMOS = 93.2 - ((dblR - 120) / 10)
                             End If
 
-                            dblMOS = dblMOS - (dblPacketLossPct * lngPacketSize)
+                            dblMOS = dblMOS - (dblPacketLossPct * intMOSLossPenalty)
 
                             dblMOS = 1 + (0.035 * dblMOS) + (0.000007 * dblMOS * (dblMOS - 60) * (100 - dblMOS))
                             dblMOS = Math.Round(dblMOS, 2) ' Shorten it to two decimal places
@@ -1825,7 +1824,7 @@ Partial Public Class SUTMDatabase
             theListView.Items.AddRange(itmItems.ToArray)
             ' After the loop lngX is one past the last index, so this is the number of items
             ' added, 0 with no hosts.
-            bolReturn = lngX
+            lngReturn = lngX
             itmItems = Nothing
 
             If autoSizeColumns = True Then
@@ -1861,7 +1860,7 @@ Partial Public Class SUTMDatabase
             theListView.EndUpdate()
         End Try
 
-        Return bolReturn
+        Return lngReturn
 
     End Function
 
@@ -1901,7 +1900,7 @@ Partial Public Class SUTMDatabase
         Dim strSQLFail As String = ""
 
 
-        Dim bolReturn As Long = -1
+        Dim lngReturn As Long = -1
         Dim dteLastFail As Date
         Dim bolRedraw As Boolean = False
         Dim bolColourGrade As Boolean = My.Settings.ColourGradeLatency
@@ -1924,7 +1923,7 @@ Partial Public Class SUTMDatabase
         _connectDBObjects(cmdFail, adpFail)
 
         Try
-            bolReturn = 0
+            lngReturn = 0
 
             Dim strLastFilterSQL As String = Replace(strFilterSQL, "Dupe1", "tblLogs")
             Dim strLastOnlyFilterSQL As String = strLastFilterSQL
@@ -2087,7 +2086,7 @@ Partial Public Class SUTMDatabase
                 End With
             Next
             theListView.Items.AddRange(itmItems.ToArray)
-            bolReturn = lngX
+            lngReturn = lngX
             itmItems = Nothing
 
             If autoSizeColumns = True Then
@@ -2123,7 +2122,7 @@ Partial Public Class SUTMDatabase
             theListView.EndUpdate()
         End Try
 
-        Return bolReturn
+        Return lngReturn
 
     End Function
 
