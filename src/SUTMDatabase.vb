@@ -2199,11 +2199,11 @@ Partial Public Class SUTMDatabase
                 itmItems(lngX).Tag = adoData.Tables("theData").Rows(lngX).Item(intStartColumn)
                 ' Values other than 0, 1 or 2 leave the item with no image.
                 Select Case adoData.Tables("theData").Rows(lngX).Item(intImageIndexColumn)
-                    Case 0
+                    Case EventType.TypeInfo
                         itmItems(lngX).ImageIndex = 0
-                    Case 1
+                    Case EventType.TypeWarn
                         itmItems(lngX).ImageIndex = 1
-                    Case 2
+                    Case EventType.TypeError
                         itmItems(lngX).ImageIndex = 2
                 End Select
 

@@ -827,7 +827,7 @@ LogInsert:
     Private Sub chtGraph_GetToolTipText(sender As Object, e As ToolTipEventArgs) Handles chtGraph.GetToolTipText
 
         'Only show tooltips when not viewing the uptime graph
-        If My.Settings.GraphType <> 6 Then
+        If My.Settings.GraphType <> SeriesChartType.FastLine Then
 
             Select Case e.HitTestResult.ChartElementType
 
