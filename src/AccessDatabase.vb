@@ -1076,9 +1076,7 @@ Public Class AccessDatabase
     ' Replace ' with '' in sql. (for sql)
     Public Function sqlString(ByVal strString As String) As String
 
-        Dim result As String
-        result = Replace(strString, "'", "''")
-        Return result
+        Return Replace(strString, "'", "''")
 
     End Function
 

@@ -1161,7 +1161,6 @@ Partial Public Class SUTMDatabase
                          Optional strIPFilter As String = "",
                          Optional strIPExFilter As String = "") As Long
         ' Returns the index count of the last item in the datasource.
-        Dim strSQL As String
         Dim returnValue As Long = -1
         Dim strTimeFilterSQL As String = ""
         Dim strTimeoutSQL As String = ""
@@ -1723,9 +1722,9 @@ Partial Public Class SUTMDatabase
                             Else
                                 dteLastFail = CType(theData(0)("Last Fail"), Date)
                                 If dteLastFail.Date = Now.Date Then
-                                    .Add(Format(CType((theData(0)("Last Fail")), Date), "h:mm:ss tt"))
+                                    .Add(Format(dteLastFail, "h:mm:ss tt"))
                                 Else
-                                    .Add(Format(CType((theData(0)("Last Fail")), Date), "d MMM h:mm tt"))
+                                    .Add(Format(dteLastFail, "d MMM h:mm tt"))
                                 End If
                             End If
                         Else
@@ -1809,9 +1808,9 @@ Partial Public Class SUTMDatabase
                             Else
                                 dteLastFail = CType(theData(0)("Last Fail"), Date)
                                 If dteLastFail.Date = Now.Date Then
-                                    .Add(Format(CType((theData(0)("Last Fail")), Date), "h:mm:ss tt"))
+                                    .Add(Format(dteLastFail, "h:mm:ss tt"))
                                 Else
-                                    .Add(Format(CType((theData(0)("Last Fail")), Date), "d MMM h:mm tt"))
+                                    .Add(Format(dteLastFail, "d MMM h:mm tt"))
                                 End If
                             End If
                         Else
@@ -2076,9 +2075,9 @@ Partial Public Class SUTMDatabase
                         Else
                             dteLastFail = CType(adoFail.Tables("theData").Rows(0)("Last Fail"), Date)
                             If dteLastFail.Date = Now.Date Then
-                                itmItems(lngX).SubItems.Add(Format(CType(adoFail.Tables("theData").Rows(0)("Last Fail"), Date), "h:mm:ss tt"))
+                                itmItems(lngX).SubItems.Add(Format(dteLastFail, "h:mm:ss tt"))
                             Else
-                                itmItems(lngX).SubItems.Add(Format(CType(adoFail.Tables("theData").Rows(0)("Last Fail"), Date), "d MMM h:mm tt"))
+                                itmItems(lngX).SubItems.Add(Format(dteLastFail, "d MMM h:mm tt"))
                             End If
                         End If
                     End If

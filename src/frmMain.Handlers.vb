@@ -385,16 +385,14 @@ LogInsert:
         ' ends only once every queued item has been sent.
         While _emailQueue.Count > 0
 
-            ' Queue items are either Discord.DiscordMessage or MailMessage. Anything that is
-            ' not a Discord message is cast to MailMessage, and a failed cast lands in the
-            ' send error handler.
-            Dim tmpType As Type = _emailQueue(0).GetType()
-
             'Update statusbar
             bgwProcessEmailQueue.ReportProgress(Nothing, "Processing notifications in queue (" & _emailQueue.Count & " in queue)...")
 
+            ' Queue items are either Discord.DiscordMessage or MailMessage. Anything that is
+            ' not a Discord message is cast to MailMessage, and a failed cast lands in the
+            ' send error handler.
             'Send the notification. If queued item is an e-mail continue processing, otherwise send the discord message
-            If tmpType.Equals(GetType(Discord.DiscordMessage)) Then
+            If TypeOf _emailQueue(0) Is Discord.DiscordMessage Then
 
                 Try
 

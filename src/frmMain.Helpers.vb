@@ -56,7 +56,7 @@ Partial Public Class frmMain
 
 
             ' The scale is relative to 96 DPI. At 144 DPI it is 1.5 and at 120 DPI it is 1.25.
-            Return CType(g.DpiX / 96, Decimal) ' Most screens are 96 DPI by default
+            Return g.DpiX / 96 ' Most screens are 96 DPI by default
         End Using
 
     End Function
@@ -213,19 +213,15 @@ Partial Public Class frmMain
     Public Function GetIP4Address() As String
         'Returns the IP4 address for this machine
         Dim strHostName As String
-        Dim strIPAddress As String
 
         GetIP4Address = String.Empty
 
         strHostName = System.Net.Dns.GetHostName()
 
         For Each ipaddress In System.Net.Dns.GetHostAddresses(strHostName)
-            strIPAddress = ipaddress.ToString
-
-            ' "InterNetwork" is the IPv4 family. The first IPv4 address wins, and String.Empty is
-            ' returned if there is none.
-            If ipaddress.AddressFamily.ToString() = "InterNetwork" Then
-                GetIP4Address = strIPAddress
+            ' The first IPv4 address wins, and String.Empty is returned if there is none.
+            If ipaddress.AddressFamily = Net.Sockets.AddressFamily.InterNetwork Then
+                GetIP4Address = ipaddress.ToString
                 Exit For
             End If
         Next

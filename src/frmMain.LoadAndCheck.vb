@@ -63,9 +63,7 @@ Partial Public Class frmMain
         Dim intCount As Integer = 0
 
         SetStatusText("Loading events...", False)
-        Dim lngResultCount As Long = logsDB.LoadEventLogData(Me.lstEvents, My.Settings.ViewMode, -1, False)
-        ' The Long result is narrowed to Integer for the caption.
-        intCount = lngResultCount
+        intCount = logsDB.LoadEventLogData(Me.lstEvents, My.Settings.ViewMode, -1, False)
 
         ' The count appears on the events tab button only when GraphOnDash is set; otherwise the
         ' caption is left alone.
@@ -221,7 +219,6 @@ Partial Public Class frmMain
         Dim stpSinglePingWait As New Stopwatch
         Dim lngTOms As Integer = My.Settings.PingTimeOut
 
-        Dim intScheduleHours As Byte() = {0, 10, 20, 30, 40, 50, 60, 70, 80, 90, 100, 110, 120, 130, 140, 150, 160, 170, 180, 190, 200}
 
         Try
 

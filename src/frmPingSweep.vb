@@ -281,8 +281,7 @@ Public Class frmPingSweep
                         Dim strHost As String
 
                         If bolResolve Then
-                            Dim strTmp As String = e.UserState
-                            strHost = GetHostNameFromIP(strTmp)
+                            strHost = GetHostNameFromIP(e.UserState)
                             ' When the name lookup returns nothing, the address stands in as the
                             ' host name. This means rows added here never have an empty Hostname.
                             If strHost = "" Then
@@ -434,7 +433,6 @@ Public Class frmPingSweep
 
             ' The timeout is in milliseconds, as Ping.SendAsync expects.
             Dim intPingTimeout As Int32 = My.Settings.PingTimeOut
-            Dim strMessage() As Byte = {0, 10, 20, 30, 40, 50, 60, 70, 80, 90, 100, 110, 120, 130, 140, 150, 160, 170, 180, 190, 200}
 
             ' Clear the hosts dataset
             dsHosts.Tables(0).Clear()

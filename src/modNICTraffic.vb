@@ -26,9 +26,7 @@ Module modNICTraffic
         Try
             cboComboBox.Items.Clear()
             Dim pc As New PerformanceCounterCategory("Network Interface")
-            Dim instances() As String
-            instances = pc.GetInstanceNames()
-            For Each instance As String In instances
+            For Each instance As String In pc.GetInstanceNames()
                 cboComboBox.Items.Add(instance)
             Next
         Catch ex As Exception
