@@ -259,8 +259,8 @@ Public Class PersistForm
 
         ' #############################################################################################################################
 
-        Dim lngHeight As String
-        Dim lngWidth As String
+        Dim lngHeight As Long
+        Dim lngWidth As Long
 
         ' A default of -1 means "use the form's current size", and that fallback is used only when
         ' the stored setting is -1. Height and width fall back independently.
