@@ -10,7 +10,7 @@ Partial Public Class frmMain
 
 #Region "Background process"
 
-#Region "Ping sweep monitoring"
+#Region "Host check"
 
     ''' <summary>
     ''' This runs once per async ping. e.UserState carries the host ID that is spliced into the
@@ -697,7 +697,7 @@ LogInsert:
     ''' </summary>
     Private Sub frmMain_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
 
-        'Terminate ping sweep thread
+        'Stop the NIC monitor thread
         bgwNICMonitor.CancelAsync()
 
         'Only optimise on close if specified by the user (only on manually exiting the program, not when upgrading or killed by system)
