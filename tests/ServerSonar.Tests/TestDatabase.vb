@@ -15,6 +15,8 @@ Friend Module TestDatabase
         logsDB.DisconnectFromDatabase(False)
         Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "sonar-" & Guid.NewGuid().ToString("N") & ".db")
         Settings.Database = strFile
+        ' As after the program's first start: the main window's load does not reload the stored settings over the test's own.
+        Settings.UpgradeRequired = False
         Assert.True(appConnectToDatabase())
         Return strFile
     End Function
