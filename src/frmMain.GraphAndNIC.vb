@@ -235,8 +235,6 @@ Partial Public Class frmMain
                 ' only read the traffic once a NIC has been set
                 If My.Settings.NIC <> "" Then
                     GetNICTraffic()
-                    ' call for screen update
-                    bgwNICMonitor.ReportProgress(0)
                 Else
                     ' call to test nic selection
                     bgwNICMonitor.ReportProgress(1)
@@ -319,6 +317,9 @@ Partial Public Class frmMain
                     ' the user then deleted the threshold use
                     stsStatusbar.Invoke(Sub() stsBarUp.ForeColor = SystemColors.ControlText)
                 End If
+
+                ' call for screen update after the colours above, so that its graded colour is the one that stays
+                If My.Settings.NIC <> "" Then bgwNICMonitor.ReportProgress(0)
 
                 ' has there been any events added so reload events data
                 If bolGreaterThanEventThreshold Then bgwNICMonitor.ReportProgress(2)

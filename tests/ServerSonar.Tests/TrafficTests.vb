@@ -9,7 +9,7 @@ Public Class TrafficTests
     Public Sub SustainedDownloadOverTheThresholdLogsOneEvent()
         NewDatabase()
         Dim frmMain As New frmMain()
-        Dim objSaved As Dictionary(Of String, Object) = {"NIC", "NICScale", "NICDLEvent", "NICDLEventThresh", "NICMonitor"}.ToDictionary(Function(n) n, Function(n) Settings(n))
+        Dim objSaved As Dictionary(Of String, Object) = {"NIC", "NICScale", "NICDLEvent", "NICDLEventThresh", "NICULEvent", "NICULEventThresh", "NICColourGrade", "NICMonitor"}.ToDictionary(Function(n) n, Function(n) Settings(n))
         Dim udpSink As New Net.Sockets.UdpClient(New Net.IPEndPoint(Net.IPAddress.Loopback, 0))
         Dim bolSending As Boolean = True
         ' About 6 MB/s (some 45 MBits/s) over lo, far above the threshold of 1 MBit/s, until the test ends.
@@ -30,6 +30,10 @@ Public Class TrafficTests
         Settings.NICScale = 0
         Settings.NICDLEvent = True
         Settings.NICDLEventThresh = 1
+        ' The same traffic is the upload, far under its threshold.
+        Settings.NICULEvent = True
+        Settings.NICULEventThresh = 1000
+        Settings.NICColourGrade = True
         Settings.NICMonitor = True
         ' As under a debugger, where a worker that touches the shown window's status bar throws.
         Control.CheckForIllegalCrossThreadCalls = True
@@ -44,6 +48,9 @@ Public Class TrafficTests
             PumpUntil(Function() Not frmMain.bgwNICMonitor.IsBusy)
 
             Assert.Equal(1, Query("SELECT evtID FROM tblEvents WHERE evtDetail LIKE 'NIC download = % MBits'").Rows.Count)
+            ' Each reading leaves the labels graded: red over the threshold, the grade of the reading under it.
+            Assert.Equal(ColourGrading.colRed, frmMain.stsBarDown.ForeColor)
+            Assert.Equal(logsDB.GetNICColour(CInt(bytesUL), Settings.NICULEventThresh), frmMain.stsBarUp.ForeColor)
         Finally
             Control.CheckForIllegalCrossThreadCalls = False
             frmMain.Close()
